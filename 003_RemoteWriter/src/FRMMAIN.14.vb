@@ -1,0 +1,207 @@
+Imports LibErrorLoggerNet2
+Imports clsLanguages
+Imports clsCheckForUpdates
+Imports clsXmlSettings
+Imports System.IO.Ports
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+
+    ' variabili usate per il WebUpdate
+
+
+    ' indica la lingua impostata (11=SPA, 12=GRE)
+
+    ' definizione delle varie funzioni possibili per la parte di update del Web
+
+    'Richiesto da Progettazione Windows Form
+
+    Private Function Launch_Setup_Program(ByVal strSetupFile As String) As Boolean
+
+        Dim blnRetVal As Boolean = False
+        Try
+
+            If strSetupFile.Trim.Length = 0 Then
+                MsgBox("Attenzione ! Non è stato specificato nessun file da eseguire. ", MsgBoxStyle.Exclamation, Nothing)
+            Else
+                Dim psiSetupProgram As System.Diagnostics.ProcessStartInfo
+                psiSetupProgram = New System.Diagnostics.ProcessStartInfo()
+
+                Dim strFileToRun As String
+                Dim strArguments As String
+
+                ' verifica se si tratta di un file di installazione di pacchetto
+                Dim strFileExt = System.IO.Path.GetExtension(strSetupFile).ToLower
+
+
+                If strFileExt.Length > 0 AndAlso (strFileExt = ".msi" Or strFileExt = ".exe") Then
+
+                    ' lancia il programma
+
+                    strFileToRun = strSetupFile
+                    strArguments = ""
+
+                    psiSetupProgram.FileName = strFileToRun
+                    psiSetupProgram.Arguments = strArguments
+                    psiSetupProgram.WindowStyle = ProcessWindowStyle.Normal
+
+
+                    System.Diagnostics.Process.Start(psiSetupProgram)
+                    blnRetVal = True
+
+                End If
+
+            End If
+
+
+        Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message & " - " & System.Reflection.MethodBase.GetCurrentMethod().Name & " general - SetupFile : [" & strSetupFile & "]", True)
+        End Try
+
+        Return blnRetVal
+
+    End Function
+
+
+    Private Sub Event_Updates_SomeThingUpdated(ByVal obj_Argument As Object) Handles locUpdateTask.onSomethingUpdated
+
+        Try
+
+            Dim lst_Strings As List(Of String)
+            Dim str_Item As String
+            Dim strUpdatedFiles As String = String.Empty
+            If obj_Argument IsNot Nothing Then
+
+                lst_Strings = CType(obj_Argument, List(Of String))
+
+                For Each str_Item In lst_Strings
+
+                    If strUpdatedFiles.Length > 0 Then strUpdatedFiles = strUpdatedFiles & ", "
+
+                    strUpdatedFiles = strUpdatedFiles & str_Item
+
+
+                    i32_NumUpdatedFiles = i32_NumUpdatedFiles + 1
+                Next
+
+            End If
+
+            MsgBox("Updated files: " & strUpdatedFiles, MsgBoxStyle.OkOnly, Nothing)
+
+
+
+        Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message & " - " & System.Reflection.MethodBase.GetCurrentMethod().Name & " -  general", True)
+        End Try
+
+    End Sub
+
+
+    Public Sub WebUpdate_UpdateToolStrip()
+
+        Try
+
+
+            If bln_WebUpdate_DisplayUpdate Then
+                bln_WebUpdate_DisplayUpdate = False
+
+                If i32_WebUpdate_Value < ToolStripProgressBar_WebUpdates.Maximum Then
+                    ToolStripProgressBar_WebUpdates.Value = i32_WebUpdate_Value
+                Else
+                    i32_WebUpdate_Value = ToolStripProgressBar_WebUpdates.Maximum
+                    ToolStripProgressBar_WebUpdates.Value = ToolStripProgressBar_WebUpdates.Maximum
+                End If
+
+                If bln_WebUpdate_Finished Then
+
+                    ToolStripProgressBar_WebUpdates.Visible = False
+
+                    ' cancella lo sfondo in rosso
+                    ToolStripUpdatesStatus.BackColor = Control.DefaultBackColor
+
+                    Dim strTextToShow As String
+                    Dim strByToolTip As String
+
+                    If i32_Update_Errors > 0 Then
+                        strTextToShow = "Update: failed"
+                        strByToolTip = "updates failed."
+                    Else
+
+                        Select Case En_CheckUpdate_Status
+
+                            Case clsCheckForUpdates.EnumCheckStatus.STAT_ALL_OK_NORMAL_UPDATED
+
+                                If bln_WebUpdate_NewVerNotInstalled Then
+                                    strTextToShow = "Update: prog not updated"
+                                    strByToolTip = "The application has not been updated to the new version. Some file updated."
+                                Else
+                                    strTextToShow = "Update: ok, updated"
+                                    strByToolTip = "Updates have been applied. Files Updated : " & i32_NumUpdatedFiles.ToString
+                                End If
+
+                            Case clsCheckForUpdates.EnumCheckStatus.STAT_ALL_OK_NO_CHANGES
+                                If bln_WebUpdate_NewVerNotInstalled Then
+                                    strTextToShow = "Update: not updated"
+                                    strByToolTip = "The application has not been updated to the new version. No changes have been made."
+                                Else
+                                    strTextToShow = "Update: ok"
+                                    strByToolTip = "The application and files are already updated. No changes have been made."
+                                End If
+
+                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_ERRORFTP_CONNECT
+                                strTextToShow = "Update: failed"
+                                strByToolTip = "updates failed : Error in ftp connection (" & MyAppSettings.Glob.Key_ConfData_UpdateSite & ")"
+
+                            Case clsCheckForUpdates.EnumCheckStatus.STAT_ERR_NO_FILES_FOUND_IN_REMOTE_FOLDER
+                                strTextToShow = "Update: failed"
+                                strByToolTip = "updates failed : no files for updates found (" & MyAppSettings.Glob.Key_ConfData_UpdateSite & ")"
+
+                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_UNEXPECTED_ERROR_DURING_UPDATE
+                                strTextToShow = "Update: failed"
+                                strByToolTip = "updates failed : an unexpected error occurred during the update procedure. Please check the log file."
+
+                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_KO_UNDEFINED
+                                strTextToShow = "Update: not compl."
+                                strByToolTip = "updates not completed."
+
+                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_GENERIC_ERROR
+                                strTextToShow = "Update: failed"
+                                strByToolTip = "generic error occurred during the update procedure."
+
+                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_UNDEFINED_STATUS
+                                strTextToShow = "Update: undef."
+                                strByToolTip = "undefined status after the update procedure."
+
+                            Case Else
+                                strTextToShow = "Update: unexp."
+                                strByToolTip = "unexpected status after Updates (" & En_CheckUpdate_Status.ToString & ")"
+                        End Select
+
+                    End If
+
+                    ToolStripUpdatesStatus.Text = strTextToShow
+                    ToolStripUpdatesStatus.ToolTipText = strByToolTip
+                End If
+
+            End If
+
+        Catch expToolStrip As Exception
+            LibErrorLogToDiskNet2.Log(expToolStrip.Message & " - " & System.Reflection.MethodBase.GetCurrentMethod().Name & " -  general", True)
+        End Try
+
+    End Sub
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class
