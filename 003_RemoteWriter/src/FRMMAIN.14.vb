@@ -98,6 +98,56 @@ Partial Public Class frmMain
     End Sub
 
 
+    ''' <summary>
+    ''' Starts the check for a newer setup and newer board files on the update site. The check runs on
+    ''' its own thread; its events set the fields that WebUpdate_UpdateToolStrip shows.
+    ''' </summary>
+    Public Sub WebUpdate_2022_Exec()
+        Try
+            i32_NumUpdatedFiles = 0
+            En_CheckUpdate_Status = EnumCheckStatus.not_completed
+            i32_Update_Errors = 0
+            i32_WebUpdate_Value = 0
+            bln_WebUpdate_Finished = False
+            bln_WebUpdate_DisplayUpdate = True
+            bln_WebUpdate_NewVerNotInstalled = False
+            ToolStripUpdatesStatus.Visible = True
+            ToolStripProgressBar_WebUpdates.Visible = True
+
+            Dim tFolders() As CheckForUpdatesFolder = {
+                New CheckForUpdatesFolder("Boards", "Boards", UpdateFileType.filesWithVersionInside, {".txt"}, False),
+                New CheckForUpdatesFolder("Setup", ".", UpdateFileType.setupFiles, {".exe", ".msi"}, False)}
+
+            locUpdateTask = New CheckForUpdates(New CheckForUpdatesInfos(MyAppSettings.Glob.Key_ConfData_UpdateSite,
+                                                                         FTP_USERNAME, FTP_PASSWORD,
+                                                                         System.IO.Path.Combine(strApplicationFilesPath, "Temp"),
+                                                                         strApplicationFilesPath, False, tFolders))
+        Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message & " - " & System.Reflection.MethodBase.GetCurrentMethod().Name & " -  general", True)
+        End Try
+    End Sub
+
+    Private Sub Event_Updates_CheckingFile(ByVal fileName As String, ByVal En_CheckStatus As EnumCheckStatus, ByVal str_ErrorMessage As String) Handles locUpdateTask.onCheckingFile
+        ' Runs on the check's thread: only the fields read by WebUpdate_UpdateToolStrip change here.
+        If En_CheckStatus = EnumCheckStatus.not_completed Then
+            i32_WebUpdate_Value += 1
+        ElseIf En_CheckStatus = EnumCheckStatus.error_access_denied Then
+            i32_Update_Errors += 1
+        Else
+            En_CheckUpdate_Status = En_CheckStatus
+            bln_WebUpdate_Finished = True
+        End If
+        bln_WebUpdate_DisplayUpdate = True
+    End Sub
+
+    Private Sub Event_Updates_NewProgramVersion(ByVal fileName As String) Handles locUpdateTask.onNewProgramVersion
+        If MsgBox("A new version of the program is available (" & System.IO.Path.GetFileName(fileName) & "). Install it now ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            Launch_Setup_Program(fileName)
+        Else
+            bln_WebUpdate_NewVerNotInstalled = True
+        End If
+    End Sub
+
     Public Sub WebUpdate_UpdateToolStrip()
 
         Try
@@ -130,7 +180,7 @@ Partial Public Class frmMain
 
                         Select Case En_CheckUpdate_Status
 
-                            Case clsCheckForUpdates.EnumCheckStatus.STAT_ALL_OK_NORMAL_UPDATED
+                            Case clsCheckForUpdates.EnumCheckStatus.completed_OK_some_updated
 
                                 If bln_WebUpdate_NewVerNotInstalled Then
                                     strTextToShow = "Update: prog not updated"
@@ -140,7 +190,7 @@ Partial Public Class frmMain
                                     strByToolTip = "Updates have been applied. Files Updated : " & i32_NumUpdatedFiles.ToString
                                 End If
 
-                            Case clsCheckForUpdates.EnumCheckStatus.STAT_ALL_OK_NO_CHANGES
+                            Case clsCheckForUpdates.EnumCheckStatus.completed_OK_already_updated
                                 If bln_WebUpdate_NewVerNotInstalled Then
                                     strTextToShow = "Update: not updated"
                                     strByToolTip = "The application has not been updated to the new version. No changes have been made."
@@ -149,27 +199,27 @@ Partial Public Class frmMain
                                     strByToolTip = "The application and files are already updated. No changes have been made."
                                 End If
 
-                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_ERRORFTP_CONNECT
+                            Case clsCheckForUpdates.EnumCheckStatus.error_ftp_connection
                                 strTextToShow = "Update: failed"
                                 strByToolTip = "updates failed : Error in ftp connection (" & MyAppSettings.Glob.Key_ConfData_UpdateSite & ")"
 
-                            Case clsCheckForUpdates.EnumCheckStatus.STAT_ERR_NO_FILES_FOUND_IN_REMOTE_FOLDER
+                            Case clsCheckForUpdates.EnumCheckStatus.error_no_files
                                 strTextToShow = "Update: failed"
                                 strByToolTip = "updates failed : no files for updates found (" & MyAppSettings.Glob.Key_ConfData_UpdateSite & ")"
 
-                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_UNEXPECTED_ERROR_DURING_UPDATE
+                            Case clsCheckForUpdates.EnumCheckStatus.error_catched
                                 strTextToShow = "Update: failed"
                                 strByToolTip = "updates failed : an unexpected error occurred during the update procedure. Please check the log file."
 
-                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_KO_UNDEFINED
+                            Case clsCheckForUpdates.EnumCheckStatus.not_completed
                                 strTextToShow = "Update: not compl."
                                 strByToolTip = "updates not completed."
 
-                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_GENERIC_ERROR
+                            Case clsCheckForUpdates.EnumCheckStatus.generic_error
                                 strTextToShow = "Update: failed"
                                 strByToolTip = "generic error occurred during the update procedure."
 
-                            Case clsCheckForUpdates.EnumCheckStatus.NO_ALL_UNDEFINED_STATUS
+                            Case clsCheckForUpdates.EnumCheckStatus.undefined
                                 strTextToShow = "Update: undef."
                                 strByToolTip = "undefined status after the update procedure."
 

@@ -3,12 +3,6 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Data and FAT addresses are negative Longs. Shifting and masking them splits each into two
-    ''' 16-bit words, and the high word keeps the two's-complement upper bits.
-    ''' </summary>
-    Const WEB_DAT_ADDR_IN_FLASH = -130304&
-    Const WEB_FAT_ADDR_IN_FLASH = -130816&
 
 #Region "Colori"
 #End Region

@@ -726,6 +726,52 @@ Partial Public Class frmMain
             LibErrorLogToDiskNet2.Log("bt_SendWebPages_Click.", True)
         End Try
     End Sub
+    ''' <summary>
+    ''' Reads txt_FlashRead_NByte bytes (1 to 128) of the board's flash at txt_FlashRead_Addr with the
+    ''' read-back of Firmware_Verify (address command at base + 95, frame at base + 101) on the
+    ''' web-page base 62000, and shows them. False on a bad address or count or a Modbus error.
+    ''' </summary>
+    Private Function ReadWebPagesFromFlasSPI() As Boolean
+        Dim i32_Buff(300) As Integer
+        Dim i32_NumBytes As Integer
+        Dim i64_Addr As Long
+        Dim i16_Addr As Short
+        Dim strBytes As String = String.Empty
+
+        If Not IsNumeric(txt_FlashRead_NByte.Text) Or Not IsNumeric(txt_FlashRead_Addr.Text) Then Return False
+        i32_NumBytes = CInt(txt_FlashRead_NByte.Text)
+        i64_Addr = CLng(txt_FlashRead_Addr.Text)
+        If i32_NumBytes < 1 Or i32_NumBytes > 128 Or i64_Addr < 0 Or i64_Addr > &HFFFFFFFFL Then Return False
+
+        If Not blnConnectionActive Then
+            blnCommunicationCommitted = True
+            blnConnectionActive = OpenBoardConnection()
+            If Not blnConnectionActive Then Return False
+            Pic_Connection.Image = My.Resources.Connect_50_red
+        End If
+
+        i16_Addr = CShort(txtMBAddr.Text)
+        i32_Buff(0) = 256
+        i32_Buff(1) = CInt(i64_Addr And &HFFFF)
+        i32_Buff(2) = CInt(i64_Addr >> 16)
+        i32_Buff(3) = &HA2
+        If MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, 62000 + 95, 4, i32_Buff) <> EnumMessageErrors.R_ERROR_NONE Then Return False
+        Threading.Thread.Sleep(100)
+        ' The frame read back is laid out as in Firmware_Verify: 16 header words, then the data
+        ' words high byte first, then the end word.
+        If MB_IntSel_ReadHoldingRegisters(Modbus_Interface, i16_Addr, 62000 + 101, CShort(16 + (i32_NumBytes + 1) \ 2 + 1), i32_Buff) <> EnumMessageErrors.R_ERROR_NONE Then Return False
+
+        For i As Integer = 0 To i32_NumBytes - 1
+            If i Mod 2 = 0 Then
+                strBytes &= (i32_Buff(16 + i \ 2) >> 8).ToString("X2") & " "
+            Else
+                strBytes &= (i32_Buff(16 + i \ 2) And &HFF).ToString("X2") & " "
+            End If
+        Next
+        MsgBox("Flash SPI &H" & Hex(i64_Addr) & " :" & vbCrLf & strBytes.Trim, MsgBoxStyle.Information)
+        Return True
+    End Function
+
     Private Sub bt_ReadWebPagesFromFlashSPI_Click(sender As Object, e As EventArgs) Handles bt_ReadWebPagesFromFlashSPI.Click
         Try
             ' A False result shows a message. An exception is only logged.

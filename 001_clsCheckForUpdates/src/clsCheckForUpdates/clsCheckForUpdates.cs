@@ -1155,6 +1155,8 @@ namespace clsCheckForUpdates
         catch (Exception ex)
         {
           RWLogger.LogException(ex);
+          client.Dispose();
+          client = null;
         }
       }
 
