@@ -127,6 +127,23 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub ChekWebUpdatesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ChekWebUpdatesToolStripMenuItem.Click
+        WebUpdate_2022_Exec()
+    End Sub
+
+    Private Sub ToolStripComboBox_AutomaticUpdatesEnable_TextChanged(sender As Object, e As EventArgs) Handles ToolStripComboBox_AutomaticUpdatesEnable.TextChanged
+        ' Load's own assignment comes before bln_Accept_AutomaticUpdate_Change is set, and is not saved.
+        If bln_Accept_AutomaticUpdate_Change Then
+            MyAppSettings.Glob.Key_WebUpdates_Automatic = (ToolStripComboBox_AutomaticUpdatesEnable.Text = "Enabled")
+            MyAppSettings.Glob.Save()
+            ToolStripUpdatesStatus.Visible = MyAppSettings.Glob.Key_WebUpdates_Automatic
+        End If
+    End Sub
+
+    Private Sub ToolStripUpdatesStatus_Click(sender As Object, e As EventArgs) Handles ToolStripUpdatesStatus.Click
+        MsgBox(ToolStripUpdatesStatus.ToolTipText, MsgBoxStyle.Information)
+    End Sub
+
     Private Sub Event_Updates_CheckingFile(ByVal fileName As String, ByVal En_CheckStatus As EnumCheckStatus, ByVal str_ErrorMessage As String) Handles locUpdateTask.onCheckingFile
         ' Runs on the check's thread: only the fields read by WebUpdate_UpdateToolStrip change here.
         If En_CheckStatus = EnumCheckStatus.not_completed Then

@@ -571,7 +571,7 @@ Partial Public Class frmMain
     Private Sub ModbusCRCCalculatorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ModbusCRCCalculatorToolStripMenuItem.Click
         frmMB_Calc_CRC.Show()
     End Sub
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click, ExitToolStripMenuItem1.Click
         Application.Exit()
     End Sub
 

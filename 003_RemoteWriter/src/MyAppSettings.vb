@@ -15,7 +15,7 @@ Namespace Global.clsXmlSettings
         Public KeyDev1_SerialPort_Baud As String = "9600"
         Public KeyDev1_SerialPort_Parity_Index As Integer = 0
         Public KeyDev1_SerialPort_NBit As String = "8"
-        Public KeyDev1_SerialPort_StopBit_Index As Integer = 0
+        Public KeyDev1_SerialPort_StopBit_Index As Integer = 1
         Public KeyDev1_SerialPort_HandShake_index As Integer = 0
         Public KeyDev1_SerialPort_IsUSB As Integer = 0
         Public KeyInterface As Short = 2

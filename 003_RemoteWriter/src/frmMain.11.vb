@@ -596,6 +596,17 @@ Partial Public Class frmMain
         End Try
     End Function
 
+    Private Sub bt_Verify_FW_Compatibility_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_Verify_FW_Compatibility.Click
+        Dim i32_CodeToSim As Integer
+        If Not IsNumeric(txt_FW_Compatib_1.Text) Or Not IsNumeric(txt_FW_Compatib_2.Text) Then
+            MsgBox("FW Code not valid !", MsgBoxStyle.Exclamation)
+        ElseIf Verify_FW_Compatibility(CInt(txt_FW_Compatib_1.Text), CInt(txt_FW_Compatib_2.Text), i32_CodeToSim) Then
+            MsgBox("FW Codes compatible. FW Code to simulate : " & i32_CodeToSim.ToString)
+        Else
+            MsgBox("FW Codes NOT compatible !", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+
 #End Region
 
 #Region " Parameters"

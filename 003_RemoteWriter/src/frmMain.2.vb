@@ -248,6 +248,7 @@ Partial Public Class frmMain
                 ' next click tries again.
                 If blnConnectionActive Then
                     Pic_Connection.Image = My.Resources.Connect_50_red
+                    TimerBoardInterrogation.Enabled = True
                 End If
             Else
                 blnConnectionActive = False

@@ -855,6 +855,63 @@ Partial Public Class frmMain
         End Try
     End Function
 
+    Private Sub bt_DevInfo_ReqAuxData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_DevInfo_ReqAuxData.Click
+        Try
+            If Not Modbus_Request_AuxData() Then
+                MsgBox("Request Failed !")
+            End If
+        Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message & "- bt_DevInfo_ReqAuxData_Click - ", True)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Reads the aux data input registers. For aux data n (0 to 2) the low word of its value is word
+    ''' 3n, the high word 3n + 1 (as the tank request reads its 32-bit values) and its valid flag
+    ''' (not 0 = valid) word 3n + 2; the other words are not used.
+    ''' </summary>
+    Public Function Modbus_Request_AuxData() As Boolean
+        Dim int_reg_array(300) As Integer
+        Dim txtValues() As TextBox = {txtDevInfo_AuxData1_Val, txtDevInfo_AuxData2_Val, txtDevInfo_AuxData3_Val}
+        Dim picValid() As PictureBox = {Pic_Led_Aux_Data_Valid_1, Pic_Led_Aux_Data_Valid_2, Pic_Led_Aux_Data_Valid_3}
+
+        If (blnConnectionActive = False) Then
+            blnCommunicationCommitted = True
+            blnConnectionActive = OpenBoardConnection()
+            If (blnConnectionActive) Then
+                Me.Pic_Connection.Image = My.Resources.Connect_50_red
+            End If
+        End If
+        If Not blnConnectionActive Then Return False
+
+        If MB_IntSel_ReadInputRegisters(Modbus_Interface, CShort(txtMBAddr.Text), MB_IREG_AUXDATA_START_REG, MB_IREG_AUXDATA_NREGS, int_reg_array) <> EnumMessageErrors.R_ERROR_SUCCESS Then
+            Return False
+        End If
+        For i As Integer = 0 To 2
+            txtValues(i).Text = ((CUInt(int_reg_array(3 * i + 1)) << 16) + CUInt(int_reg_array(3 * i))).ToString
+            picValid(i).BackColor = If(int_reg_array(3 * i + 2) <> 0, ColorAuxValid, ColorAuxNotValid)
+        Next
+        Return True
+    End Function
+    Private Sub brReadDevID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brReadDevID.Click
+        Try
+            If blnConnectionActive Then
+                Device_Connection()
+            End If
+            blnCommunicationCommitted = True
+            If OpenBoardConnection() Then
+                txt_ReadDevID_BoardType.Text = txtBoardCode.Text
+                txt_ReadDevID_ID.Text = txtIdCode.Text
+                Pic_Led_ReadID_Status.BackColor = ColorPassed
+            Else
+                txt_ReadDevID_BoardType.Text = String.Empty
+                txt_ReadDevID_ID.Text = String.Empty
+                Pic_Led_ReadID_Status.BackColor = ColorNotPassed
+            End If
+            CloseBoardConnection()
+        Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message & "- brReadDevID_Click - ", True)
+        End Try
+    End Sub
     Private Sub bt_DevInfo_ReqTank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_DevInfo_ReqTank.Click
         Try
 

@@ -46,6 +46,7 @@ namespace Libraries.Tests
       lang.LoadFormStrings(ref form);
       Assert.Equal("Name", label.Text);
       Assert.Equal("Exit", file.DropDownItems[0].Text);
+      File.Delete(Path.Combine(dataFolder, "Lang.ini"));
     }
 
     [Fact]
