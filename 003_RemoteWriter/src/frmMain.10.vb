@@ -542,7 +542,11 @@ Partial Public Class frmMain
                     Case Else
                         .StopBits = System.IO.Ports.StopBits.One
                 End Select
-                .ReceivedBytesThreshold = 1
+                Try
+                    .ReceivedBytesThreshold = 1
+                Catch ex As NotImplementedException
+                    ' Mono's SerialPort does not implement it; 1 is the default.
+                End Try
                 'Handshake
                 Select Case cboHandshake.SelectedIndex
                     Case 0

@@ -1523,7 +1523,11 @@ Open_Connection_Exit:
                     Case Else
                         .StopBits = System.IO.Ports.StopBits.One
                 End Select
-                .ReceivedBytesThreshold = 1
+                Try
+                    .ReceivedBytesThreshold = 1
+                Catch ex As NotImplementedException
+                    ' Mono's SerialPort does not implement it; 1 is the default.
+                End Try
                 Select Case cboHandshake.SelectedIndex
                     Case 0
                         .Handshake = System.IO.Ports.Handshake.None

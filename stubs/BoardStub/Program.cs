@@ -197,7 +197,7 @@ public class Board
 
   public void ServeRtu(string path)
   {
-    using (var port = new FileStream(path, FileMode.Open, FileAccess.ReadWrite))
+    using (var port = new FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1))
     {
       var buffer = new List<byte>();
       byte[] one = new byte[256];
