@@ -15,11 +15,11 @@ namespace Libraries.Tests
     public readonly string Root = Path.Combine(Path.GetTempPath(), "rwftp-" + Guid.NewGuid().ToString("N"));
     private readonly Process process;
 
-    public FtpServer(string address)
+    public FtpServer(string address, string password = Password)
     {
       Directory.CreateDirectory(Root);
       process = Process.Start(new ProcessStartInfo("/usr/bin/python3",
-        $"-m pyftpdlib -i {address} -p 21 -d {Root} -u {User} -P \"{Password}\"")
+        $"-m pyftpdlib -i {address} -p 21 -d {Root} -u {User} -P \"{password}\"")
       { UseShellExecute = false, RedirectStandardError = true, RedirectStandardOutput = true });
       process.ErrorDataReceived += (s, e) => { };
       process.BeginErrorReadLine();
