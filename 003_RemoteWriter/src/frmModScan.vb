@@ -364,14 +364,15 @@ Open_Connection_Exit:
             DataGrid_MBI.Rows.Clear()
             Dim NumCol As Integer = 3
             Dim NumRig As Integer = NumRegs
-            ReDim RigaSetup(NumCol)
+            ' One value a grid column (register, hex, decimal); Mono refuses a row with more values.
+            ReDim RigaSetup(NumCol - 1)
             Dim iScan, iCol, iReg As Integer
             For iScan = 0 To NumRig - 1
                 ' Column 0 shows the UI register number: RegAddr 1 with NumRegs 10 gives rows 1 to
                 ' 10.
                 iReg = RegAddr + iScan
                 RigaSetup(0) = iReg.ToString
-                For iCol = 0 To NumCol - 1
+                For iCol = 0 To NumCol - 2
                     RigaSetup(iCol + 1) = String.Empty
                 Next iCol
                 DataGrid_MBI.Rows.Add(RigaSetup)
@@ -1178,8 +1179,10 @@ Open_Connection_Exit:
             ' theTxMsg holds one Char per byte. byTx has 301 entries, so the request must not be
             ' longer than that. The largest frame built here, a Preset Multiple of 120 registers,
             ' is 9 + 240 = 249 bytes.
+            ' The frame is built with ChrW, so AscW gives each byte back (Asc maps &H80-&H9F to "?"
+            ' where the ANSI code page lacks them).
             For iScan = 0 To theTxMsg.Length - 1
-                byTx(iScan) = CByte(Asc(chTx(iScan)))
+                byTx(iScan) = CByte(AscW(chTx(iScan)))
             Next iScan
 
             '  repeat the call if the answer is not correct
@@ -1374,7 +1377,7 @@ Open_Connection_Exit:
             ' btStep is a Byte, so at most 255 characters can be processed. A longer string raises
             ' an overflow, which is caught below, and the CRC comes back as 0.
             For btStep = 1 To strBuffer.Length
-                lngOneByte = CUInt(Asc(strBuffer.Substring(btStep - 1, 1)))
+                lngOneByte = CUInt(AscW(strBuffer.Substring(btStep - 1, 1)))
                 lngFCS = lngFCS Xor lngOneByte
                 lngFCS = lngFCS And &HFFFF&
                 Dim i As Byte = 0

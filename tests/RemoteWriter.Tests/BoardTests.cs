@@ -110,5 +110,34 @@ namespace RemoteWriter.Tests
         Assert.Equal(Color.LightGreen, Ui.Get<PictureBox>(form, "Pic_Led_Aux_Data_Valid_3").BackColor);
       }
     }
+
+    [Fact]
+    public void ModbusInterrogationPollsIntoTheGridOverTcpAndSerial()
+    {
+      using (var board = new BoardProcess(Registers + "H 5 1234\nH 6 65535\n", serial: true))
+      {
+        foreach (bool serial in new[] { false, true })
+        {
+          var scan = new frmModScan();
+          scan.Show();
+          Ui.Get<TabControl>(scan, "TabControlInterface").SelectedIndex = serial ? 0 : 1;
+          Ui.Get<ComboBox>(scan, "cboCOMPorts").Text = board.ProgramEnd;
+          Ui.Get<TextBox>(scan, "txt_IPAddress").Text = "127.0.0.1";
+          Ui.Get<TextBox>(scan, "txt_TcpPort").Text = board.Port.ToString();
+          Ui.Get<ComboBox>(scan, "cbo_MB_Func").Text = serial ? "03: Holding Reg." : "04: Input Reg.";
+          Ui.Get<TextBox>(scan, "txtMB_Reg").Text = serial ? "5" : "108";
+          Ui.Get<TextBox>(scan, "txtMB_Len").Text = "2";
+          Ui.Click(scan, "btConnect");
+          Ui.Pump(1500);
+          Ui.Click(scan, "btStop");
+
+          var rows = Ui.Get<DataGridView>(scan, "DataGrid_MBI").Rows;
+          Assert.Equal(serial ? "04D2 H" : "1234 H", rows[0].Cells[1].Value);
+          Assert.Equal(serial ? 65535 : 22136, rows[1].Cells[2].Value);
+          Assert.False(Ui.Get<Timer>(scan, "TimerBoardInterrogation").Enabled);
+          scan.Dispose();
+        }
+      }
+    }
   }
 }
