@@ -6,7 +6,16 @@
 //   BoardStub --port 1502 [--rtu /tmp/ttyRW1] [--bus 1] --objects "VENDOR|PRODUCT|RW02502410123"
 //             [--extended TEXT] [--regs FILE]
 //
-// --objects are the device identification objects 0, 1, 2; --extended is object 0x80.
+// --objects are the device identification objects 0, 1, 2 (object 2: characters 5-8 the firmware
+// code, 9-12 the revision); --extended is object 0x80. --base is the first register of the update
+// commands (RWboards.txt column 5); the web-page commands sit on 62000, and --web-address is the
+// flash address of the web data area (default 0x20300).
+// Update commands (register numbers as the program numbers them, B = base): B+1/B+11 enable and
+// erase (status at B+11: 2 busy, then 3 done), frames at B+101 stored by sequence with the resume
+// registers B+23 (total) and B+24 (next), B+95 read-back address (frames replayed at B+101), B+201
+// switch (no reply for the codes the program expects silence from, then the revision of the frames
+// received). Web pages: 62011 erase, data packets at 62301 stored from the web data address,
+// 62012 commit (status 62015 = 10), read-back at 62095/62101 from the stored data.
 // The register file has one register a line: H or I, the register number as the program numbers it
 // (wire address + 1), then a number or a "quoted text" (two characters a register, high byte first).
 using System;
@@ -24,6 +33,15 @@ public class Board
   public byte Bus = 1;
   public string[] Objects = new string[0];
   public string Extended;
+  public int Base = 10000;
+  public int WebAddress = 0x20300;
+  private const int WebBase = 62000;
+  private static readonly int[] SilentSwitchCodes = { 200, 230, 235, 241, 288, 351 };
+  private readonly Dictionary<int, ushort[]> frames = new Dictionary<int, ushort[]>();
+  private readonly byte[] webData = new byte[1 << 20];
+  private int eraseReads;
+  private int frameReplay = -1;
+  private int webReplay = -1;
   private readonly object locker = new object();
 
   public void LoadRegisters(string file)
@@ -59,16 +77,20 @@ public class Board
       {
         switch (pdu[0])
         {
-          case 3: return ReadReply(3, Holding, Word(pdu, 1), Word(pdu, 3));
+          case 3:
+            PrepareRead(Word(pdu, 1), Word(pdu, 3));
+            return ReadReply(3, Holding, Word(pdu, 1), Word(pdu, 3));
           case 4: return ReadReply(4, Input, Word(pdu, 1), Word(pdu, 3));
           case 6:
             Holding[Word(pdu, 1)] = (ushort)Word(pdu, 3);
-            return pdu;
+            return AfterWrite(Word(pdu, 1), 1) ? pdu : null;
           case 16:
             Write(Word(pdu, 1), Word(pdu, 3), pdu, 6);
-            return new byte[] { 16, pdu[1], pdu[2], pdu[3], pdu[4] };
+            return AfterWrite(Word(pdu, 1), Word(pdu, 3)) ? new byte[] { 16, pdu[1], pdu[2], pdu[3], pdu[4] } : null;
           case 23:
             Write(Word(pdu, 5), Word(pdu, 7), pdu, 10);
+            AfterWrite(Word(pdu, 5), Word(pdu, 7));
+            PrepareRead(Word(pdu, 1), Word(pdu, 3));
             return ReadReply(23, Holding, Word(pdu, 1), Word(pdu, 3));
           case 17:
             return new byte[] { 17, 2, Bus, 0xFF };
@@ -81,6 +103,88 @@ public class Board
       {
         return Exception(pdu[0], 3);
       }
+    }
+  }
+
+  private static int Wire(int register) => register - 1;
+
+  /// <summary>Acts on a write of count registers from wire address; false when the board stays silent.</summary>
+  private bool AfterWrite(int address, int count)
+  {
+    foreach (int b in new[] { Base, WebBase })
+    {
+      if (Wire(b + 11) >= address && Wire(b + 11) < address + count && Holding[Wire(b + 11)] == 1)
+      {
+        Holding[Wire(b + 11)] = 2;
+        eraseReads = 0;
+        if (b == Base)
+        {
+          frames.Clear();
+          Holding[Wire(b + 23)] = Holding[Wire(b + 24)] = 0;
+        }
+        else
+        {
+          for (int i = 0; i < webData.Length; i++) webData[i] = 0xFF;
+        }
+      }
+      if (address == Wire(b + 95) && count == 4 && Holding[address + 3] == 0xA2)
+      {
+        int flash = Holding[address + 1] | Holding[address + 2] << 16;
+        if (b == Base) frameReplay = (flash >> 8) - 3;
+        else webReplay = flash - WebAddress;
+      }
+    }
+    if (address == Wire(Base + 101) && count > 16)
+    {
+      ushort[] frame = new ushort[count];
+      Array.Copy(Holding, address, frame, 0, count);
+      frames[frame[7]] = frame;
+      Holding[Wire(Base + 23)] = frame[6];
+      Holding[Wire(Base + 24)] = (ushort)(frame[7] + 1);
+    }
+    if (address == Wire(WebBase + 301) && count > 18)
+    {
+      int offset = (Holding[address + 6] - 1) * 128;
+      for (int i = 0; i < Holding[address + 10]; i++)
+        webData[offset + i] = (byte)(Holding[address + 18 + i / 2] >> (i % 2 == 0 ? 8 : 0));
+    }
+    if (Wire(WebBase + 12) >= address && Wire(WebBase + 12) < address + count && Holding[Wire(WebBase + 12)] == 1)
+    {
+      Holding[Wire(WebBase + 15)] = 10;
+    }
+    if (address == Wire(Base + 201) && Holding[address] == 61441)
+    {
+      string code = Objects.Length > 2 && Objects[2].Length >= 13 ? Objects[2] : null;
+      bool silent = code != null && Array.IndexOf(SilentSwitchCodes, int.Parse(code.Substring(5, 4))) >= 0;
+      int last = 0;
+      foreach (int sequence in frames.Keys) last = Math.Max(last, sequence);
+      if (code != null && frames.ContainsKey(last))
+        Objects[2] = code.Substring(0, 9) + frames[last][3].ToString("0000") + code.Substring(13);
+      return !silent;
+    }
+    return true;
+  }
+
+  /// <summary>Fills the registers a read of count from wire address returns, for the status and read-back commands.</summary>
+  private void PrepareRead(int address, int count)
+  {
+    foreach (int b in new[] { Base, WebBase })
+    {
+      if (address == Wire(b + 11) && Holding[address] == 2 && ++eraseReads >= 2) Holding[address] = 3;
+    }
+    if (address == Wire(Base + 101) && frameReplay >= 0)
+    {
+      Array.Clear(Holding, address, count);
+      if (frames.ContainsKey(frameReplay)) Array.Copy(frames[frameReplay], 0, Holding, address, Math.Min(count, frames[frameReplay].Length));
+      frameReplay++;
+    }
+    else if (address == Wire(WebBase + 101) && webReplay >= 0 && count > 17)
+    {
+      Array.Clear(Holding, address, 16);
+      for (int i = 0; i < count - 17; i++)
+        Holding[address + 16 + i] = (ushort)(webData[webReplay + i * 2] << 8 | webData[webReplay + i * 2 + 1]);
+      Holding[address + count - 1] = 0xCFED;
+      webReplay += (count - 17) * 2;
     }
   }
 
@@ -260,6 +364,8 @@ public class Board
         case "--objects": board.Objects = args[i + 1].Split('|'); break;
         case "--extended": board.Extended = args[i + 1]; break;
         case "--regs": board.LoadRegisters(args[i + 1]); break;
+        case "--base": board.Base = int.Parse(args[i + 1]); break;
+        case "--web-address": board.WebAddress = Convert.ToInt32(args[i + 1], 16); break;
       }
     }
     if (rtu != null) new Thread(() => board.ServeRtu(rtu)) { IsBackground = true }.Start();
