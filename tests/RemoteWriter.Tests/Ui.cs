@@ -89,10 +89,11 @@ namespace RemoteWriter.Tests
   {
     public readonly int Port = 15000 + new Random().Next(5000);
     public readonly string ProgramEnd;
+    public readonly string BoardEnd;
     private readonly Process board;
     private readonly Process socat;
 
-    public BoardProcess(string registers, string objects = "DalveRo|REWIND2|RW02502410123", bool serial = false)
+    public BoardProcess(string registers, string objects = "DalveRo|REWIND2|RW02502410123", bool serial = false, bool startBoard = true)
     {
       string regs = Path.GetTempFileName();
       File.WriteAllText(regs, registers);
@@ -101,10 +102,11 @@ namespace RemoteWriter.Tests
       {
         string id = Guid.NewGuid().ToString("N").Substring(0, 8);
         ProgramEnd = "/tmp/ttyRW0-" + id;
-        string boardEnd = "/tmp/ttyRW1-" + id;
+        string boardEnd = BoardEnd = "/tmp/ttyRW1-" + id;
         socat = Ui.Start("socat", $"pty,raw,echo=0,link={ProgramEnd} pty,raw,echo=0,link={boardEnd}", () => File.Exists(boardEnd) && File.Exists(ProgramEnd));
         rtu = " --rtu " + boardEnd;
       }
+      if (!startBoard) return;
       string exe = Path.Combine(Path.GetDirectoryName(typeof(Ui).Assembly.Location), "BoardStub.exe");
       board = Ui.Start("mono", $"{exe} --port {Port} --objects \"{objects}\" --regs {regs}{rtu}", () => Ui.Listening(Port));
     }
