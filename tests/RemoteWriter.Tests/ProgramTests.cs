@@ -1,6 +1,7 @@
 using System;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using clsXmlSettings;
 using Xunit;
@@ -28,7 +29,7 @@ namespace RemoteWriter.Tests
 
     public void Dispose()
     {
-      foreach (Form form in new System.Collections.Generic.List<Form>(Application.OpenForms.Cast<Form>())) form.Dispose();
+      foreach (Form form in Application.OpenForms.Cast<Form>().ToList()) form.Dispose();
     }
 
     [Fact]
@@ -62,6 +63,12 @@ namespace RemoteWriter.Tests
       Assert.Contains(" Pro  Ver.", form.Text);
       Assert.Contains(Ui.Get<TabPage>(form, "TPage_FW_Verify"), Ui.Get<TabControl>(form, "TC1").TabPages.Cast<TabPage>());
       Assert.Equal(1, Ui.Get<TabControl>(form, "TabControlInterface").SelectedIndex);
+      foreach (string item in new[] { "LicenseToolStripMenuItem", "ModbusCRCCalculatorToolStripMenuItem", "ModbusInterrogationToolStripMenuItem" })
+        Ui.Get<ToolStripMenuItem>(form, item).PerformClick();
+      var names = Application.OpenForms.Cast<Form>().Select(f => f.Name).ToList();
+      Assert.Contains("frmEula", names);
+      Assert.Contains("frmMB_Calc_CRC", names);
+      Assert.Contains("frmModScan", names);
       form.Dispose();
 
       Settings(s => s.Key_bln_LiteVersion = true);
@@ -176,14 +183,6 @@ namespace RemoteWriter.Tests
       {
         File.Delete(file);
       }
-    }
-  }
-
-  internal static class FormsExtensions
-  {
-    public static System.Collections.Generic.IEnumerable<T> Cast<T>(this System.Collections.IEnumerable items)
-    {
-      foreach (object item in items) yield return (T)item;
     }
   }
 }

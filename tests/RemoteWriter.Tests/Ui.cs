@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Net.Sockets;
 using System.Reflection;
 using System.Threading;
@@ -38,7 +39,7 @@ namespace RemoteWriter.Tests
       var timer = new System.Windows.Forms.Timer { Interval = 50 };
       timer.Tick += (s, e) =>
       {
-        foreach (Form open in new List<Form>(Application.OpenForms.Cast()))
+        foreach (Form open in Application.OpenForms.Cast<Form>().ToList())
         {
           if (!open.GetType().FullName.Contains("MessageBox")) continue;
           FieldInfo text = open.GetType().GetField("msgbox_text", All);
@@ -50,11 +51,6 @@ namespace RemoteWriter.Tests
       timer.Start();
       try { action(); } finally { timer.Stop(); timer.Dispose(); }
       return texts;
-    }
-
-    private static IEnumerable<Form> Cast(this FormCollection forms)
-    {
-      foreach (Form form in forms) yield return form;
     }
 
     public static frmMain StartMain()
