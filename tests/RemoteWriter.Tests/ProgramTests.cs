@@ -150,6 +150,8 @@ namespace RemoteWriter.Tests
         int sim = 0;
         Assert.Equal((byte)0, Ui.Call(form, "ReadFile_FW_Compatible", 241, name, group, sim));
         Assert.Equal((byte)2, Ui.Call(form, "ReadFile_FW_Compatible", 999, name, group, sim));
+        File.Delete(Path.Combine(DataFolder, "Boards", "FWX.txt"));
+        Assert.Equal((byte)1, Ui.Call(form, "ReadFile_FW_Compatible", 241, name, group, sim));
       }
       finally
       {
@@ -178,6 +180,8 @@ namespace RemoteWriter.Tests
         Assert.Equal(0, args[3]);
         args[0] = 500;
         Assert.Equal((byte)2, Ui.Call(form, "ReadFile_RWboards", args));
+        File.Delete(file);
+        Assert.Equal((byte)1, Ui.Call(form, "ReadFile_RWboards", args));
       }
       finally
       {
