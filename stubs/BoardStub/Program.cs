@@ -97,11 +97,11 @@ public class Board
           case 43:
             return Identification(pdu);
         }
-        return Exception(pdu[0], 1);
+        return ExceptionReply(pdu[0], 1);
       }
       catch (IndexOutOfRangeException)
       {
-        return Exception(pdu[0], 3);
+        return ExceptionReply(pdu[0], 3);
       }
     }
   }
@@ -191,7 +191,7 @@ public class Board
   private byte[] Identification(byte[] pdu)
   {
     var objects = new List<KeyValuePair<byte, string>>();
-    if (pdu[1] != 14) return Exception(43, 1);
+    if (pdu[1] != 14) return ExceptionReply(43, 1);
     if (pdu[2] == 1)
     {
       for (int i = 0; i < Objects.Length; i++) objects.Add(new KeyValuePair<byte, string>((byte)i, Objects[i]));
@@ -202,7 +202,7 @@ public class Board
     }
     else
     {
-      return Exception(43, 2);
+      return ExceptionReply(43, 2);
     }
     var reply = new List<byte> { 43, 14, pdu[2], pdu[2], 0, 0, (byte)objects.Count };
     foreach (var item in objects)
@@ -233,7 +233,7 @@ public class Board
     return reply;
   }
 
-  private static byte[] Exception(byte function, byte code) => new byte[] { (byte)(function | 0x80), code };
+  private static byte[] ExceptionReply(byte function, byte code) => new byte[] { (byte)(function | 0x80), code };
 
   private static int Word(byte[] data, int offset) => data[offset] << 8 | data[offset + 1];
 
