@@ -1,0 +1,75 @@
+Public Class RtuFrameTests
+    Implements IDisposable
+
+    Private ReadOnly program As New ProgramTests()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        program.Dispose()
+    End Sub
+
+    Private Shared Function WithCrc(ByVal ParamArray frame() As Byte) As Byte()
+        Dim crc As Integer = &HFFFF
+        For Each b As Byte In frame
+            crc = crc Xor b
+            For bit As Integer = 0 To 7
+                crc = If((crc And 1) <> 0, (crc >> 1) Xor &HA001, crc >> 1)
+            Next
+        Next
+        Dim result As Byte() = New Byte(frame.Length + 1) {}
+        frame.CopyTo(result, 0)
+        result(frame.Length) = CByte(crc And &HFF)
+        result(frame.Length + 1) = CByte(crc >> 8)
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub ReceivePathChecksCrcFunctionAndExceptions()
+        Using pair As New BoardProcess("", serial:=True, startBoard:=False)
+            Using boardEnd As New FileStream(pair.BoardEnd, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+                Dim reply As Byte() = Nothing
+                Dim responder As New Threading.Thread(
+                    Sub()
+                        Dim request As Byte() = New Byte(7) {}
+                        Try
+                            While True
+                                Dim done As Integer = 0
+                                While done < 8
+                                    done += boardEnd.Read(request, done, 8 - done)
+                                End While
+                                boardEnd.Write(reply, 0, reply.Length)
+                            End While
+                        Catch ex As Exception
+                        End Try
+                    End Sub) With {.IsBackground = True}
+                responder.Start()
+
+                ProgramTests.Settings(Sub(s)
+                                          s.KeyInterface = 1
+                                          s.KeyDev1_SerialPort_COM = pair.ProgramEnd
+                                      End Sub)
+                Dim form As frmMain = Ui.StartMain()
+                Assert.True(form.Open_Serial_Port())
+                Ui.Set(form, "blnCommunicationCommitted", True)
+                Dim words As Integer() = New Integer(3) {}
+
+                reply = WithCrc(1, 4, 2, &H12, &H34)
+                Assert.Equal(EnumMessageErrors.R_ERROR_NONE, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
+                Assert.Equal(&H1234, words(0))
+
+                reply = WithCrc(1, 4, 2, &H12, &H34)
+                reply(4) = reply(4) Xor CByte(1)
+                Assert.Equal(EnumMessageErrors.R_ERROR_NO_RESPONSE_DEVICE, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
+                Assert.Equal(EnumModbusStatus.R_ERROR_CHECKSUM, Ui.Get(Of EnumModbusStatus)(form, "ModbusRTU_Status"))
+
+                reply = WithCrc(1, 3, 2, &H12, &H34)
+                Assert.Equal(EnumMessageErrors.R_ERROR_NO_RESPONSE_DEVICE, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
+                Assert.Equal(EnumModbusStatus.R_ERROR_MODBUS_FUNCTION, Ui.Get(Of EnumModbusStatus)(form, "ModbusRTU_Status"))
+
+                reply = WithCrc(1, &H84, 2)
+                Assert.Equal(EnumMessageErrors.R_ERROR_STRUCT, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
+                Assert.Equal(EnumModbusStatus.R_ERROR_EXCEPTION, Ui.Get(Of EnumModbusStatus)(form, "ModbusRTU_Status"))
+                form.Close_Serial_Port()
+            End Using
+        End Using
+    End Sub
+End Class
