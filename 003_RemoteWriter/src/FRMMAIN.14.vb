@@ -159,7 +159,7 @@ Partial Public Class frmMain
 
     Private Sub Event_Updates_NewProgramVersion(ByVal fileName As String) Handles locUpdateTask.onNewProgramVersion
         If MsgBox("A new version of the program is available (" & System.IO.Path.GetFileName(fileName) & "). Install it now ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Launch_Setup_Program(fileName)
+            If Not Launch_Setup_Program(fileName) Then bln_WebUpdate_NewVerNotInstalled = True
         Else
             bln_WebUpdate_NewVerNotInstalled = True
         End If

@@ -492,6 +492,7 @@ Partial Public Class frmMain
                         Me.txtDevInfo_GPS_NumSat.Text = _tmpStr4
 
                         _ValRead = CType(ReadVal(45), Integer)
+                        If _ValRead > 32767 Then _ValRead -= 65536
                         Me.txtDevInfo_GPS_Altitude.Text = _ValRead.ToString
 
                         Dim HDOPVal As Double

@@ -595,9 +595,11 @@ Partial Public Class frmMain
     Private Sub TimerSerialPort_Tick(sender As Object, e As EventArgs) Handles TimerSerialPort.Tick
 
         Try
-            ' Stops polling when the port was closed while a request was pending.
+            ' Stops polling when the port was closed while a request was pending, and fails that
+            ' request so its wait loop ends.
             If serialPort.IsOpen = False Then
                 TimerSerialPort.Enabled = False
+                ModbusRTU_Status = EnumModbusStatus.R_STATUS_FAILED
                 Exit Sub
             End If
 

@@ -598,13 +598,17 @@ Partial Public Class frmMain
 
     Private Sub bt_Verify_FW_Compatibility_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_Verify_FW_Compatibility.Click
         Dim i32_CodeToSim As Integer
-        If Not IsNumeric(txt_FW_Compatib_1.Text) Or Not IsNumeric(txt_FW_Compatib_2.Text) Then
-            MsgBox("FW Code not valid !", MsgBoxStyle.Exclamation)
-        ElseIf Verify_FW_Compatibility(CInt(txt_FW_Compatib_1.Text), CInt(txt_FW_Compatib_2.Text), i32_CodeToSim) Then
-            MsgBox("FW Codes compatible. FW Code to simulate : " & i32_CodeToSim.ToString)
-        Else
-            MsgBox("FW Codes NOT compatible !", MsgBoxStyle.Exclamation)
-        End If
+        Try
+            If Not IsNumeric(txt_FW_Compatib_1.Text) Or Not IsNumeric(txt_FW_Compatib_2.Text) Then
+                MsgBox("FW Code not valid !", MsgBoxStyle.Exclamation)
+            ElseIf Verify_FW_Compatibility(CInt(txt_FW_Compatib_1.Text), CInt(txt_FW_Compatib_2.Text), i32_CodeToSim) Then
+                MsgBox("FW Codes compatible. FW Code to simulate : " & i32_CodeToSim.ToString)
+            Else
+                MsgBox("FW Codes NOT compatible !", MsgBoxStyle.Exclamation)
+            End If
+        Catch ex As Exception
+            Log("bt_Verify_FW_Compatibility_Click.", True)
+        End Try
     End Sub
 
 #End Region

@@ -39,7 +39,7 @@ Partial Public Class frmMain
                     ' Files of 3 bytes or less are skipped, so a listed file had a first byte to
                     ' move into the name's terminator word.
                     If dirFile.Length > 3 Then
-                        ListBox_WebFiles.Items.Add(dirFile)
+                        ListBox_WebFiles.Items.Add(dirFile.Name)
 
                     End If
                 Next
@@ -143,11 +143,12 @@ Partial Public Class frmMain
                                 i32CurrentFileLen += FileName.Length + 2    ' Aggiunge 2 per il Null iniziale. Ogni file va a cominicare su doppia word a ZERO
                                 tiWebFilesInfo(iFile).ui32NumTotBytes = i32CurrentFileLen
 
-                                ' The running address advances by name, terminator and data.
-                                ' Odd-length padding is added to later entries in the data loop.
-                                i64CurrentFAddr += i32CurrentFileLen
-
                                 i32CurrentFileLen += 2                      ' Aggiunge 2 per l'aggiunta alla fine di due Zero
+
+                                ' The running address advances by name, terminator, data and the
+                                ' two closing zeros. Odd-length padding is added to later entries
+                                ' in the data loop.
+                                i64CurrentFAddr += i32CurrentFileLen
                                 tiWebFilesInfo(iFile).strFileName = FileName
 
                             Catch ex As Exception

@@ -699,16 +699,6 @@ Partial Public Class frmMain
     ''' Parses ProductVersion the same way the transfer does. There is no Try here, so a part that
     ''' does not fit Int16 throws out of this handler.
     ''' </summary>
-    Private Sub btTryChr_Click(sender As Object, e As EventArgs) Handles btTryChr.Click
-        Try
-            Dim i32_Num As Integer = CInt(txtTryChr_Num.Text)
-            txtTryChr1.Text = Chr(i32_Num)
-            txtTryChrW.Text = ChrW(i32_Num)
-            txtTryConvertToChar.Text = Convert.ToChar(i32_Num)
-        Catch ex As Exception
-            LibErrorLogToDiskNet2.Log(ex.Message & " - btTryChr_Click.", True)
-        End Try
-    End Sub
     Private Sub btTryWeb1_Click(sender As Object, e As EventArgs) Handles btTryWeb1.Click
         Dim i16_idx As Int16
         Dim _version(4) As Int16
@@ -723,6 +713,17 @@ Partial Public Class frmMain
         MsgBox("trasformato")
         Return
 
+    End Sub
+    Private Sub btTryChr_Click(sender As Object, e As EventArgs) Handles btTryChr.Click
+        Try
+            Dim i32_Num As Integer = CInt(txtTryChr_Num.Text)
+            txtTryChr1.Text = String.Empty
+            txtTryChrW.Text = ChrW(i32_Num)
+            txtTryConvertToChar.Text = Convert.ToChar(i32_Num)
+            txtTryChr1.Text = Chr(i32_Num)
+        Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message & " - btTryChr_Click.", True)
+        End Try
     End Sub
 
     Private Sub bt_SendWebPages_Click(sender As Object, e As EventArgs) Handles bt_SendWebPages.Click

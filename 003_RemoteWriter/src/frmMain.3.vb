@@ -894,11 +894,10 @@ Partial Public Class frmMain
     End Function
     Private Sub brReadDevID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brReadDevID.Click
         Try
-            If blnConnectionActive Then
-                Device_Connection()
-            End If
+            ' A connected board is read over its connection, which stays open.
+            Dim blnOpened As Boolean = Not blnConnectionActive
             blnCommunicationCommitted = True
-            If OpenBoardConnection() Then
+            If If(blnOpened, OpenBoardConnection(), Modbus_Request_Serial_Number()) Then
                 txt_ReadDevID_BoardType.Text = txtBoardCode.Text
                 txt_ReadDevID_ID.Text = txtIdCode.Text
                 Pic_Led_ReadID_Status.BackColor = ColorPassed
@@ -907,7 +906,7 @@ Partial Public Class frmMain
                 txt_ReadDevID_ID.Text = String.Empty
                 Pic_Led_ReadID_Status.BackColor = ColorNotPassed
             End If
-            CloseBoardConnection()
+            If blnOpened Then CloseBoardConnection()
         Catch ex As Exception
             LibErrorLogToDiskNet2.Log(ex.Message & "- brReadDevID_Click - ", True)
         End Try

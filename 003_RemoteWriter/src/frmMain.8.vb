@@ -347,7 +347,7 @@ Partial Public Class frmMain
 
                 Threading.Thread.Sleep(100)
 
-                NumPacketRetrieve = 0
+                NumPacketRetrieve = i32PacketNumberReq - 1
                 Dim iFlag_Last_Packet As Integer = 0
 
                 Dim ui32PacketCounter As UShort

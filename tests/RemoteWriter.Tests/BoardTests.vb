@@ -82,12 +82,23 @@ Public Class BoardTests
 
     <Fact>
     Public Sub ReadIdAndAuxDataFillTheirFields()
-        Using board As New BoardProcess(Registers)
+        ' GPS status words 201 and 203 set; the altitude, wire address 245, is the stand-in's 246.
+        Using board As New BoardProcess(Registers & "I 201 1" & vbLf & "I 203 1" & vbLf & "I 246 65521" & vbLf)
             Dim form As frmMain = Start(board, False)
             Ui.Click(form, "brReadDevID")
             Assert.Contains("RW02502410123", Ui.Get(Of TextBox)(form, "txt_ReadDevID_BoardType").Text)
             Assert.Equal("9ABC56781234", Ui.Get(Of TextBox)(form, "txt_ReadDevID_ID").Text)
             Assert.Equal(Color.LightGreen, Ui.Get(Of PictureBox)(form, "Pic_Led_ReadID_Status").BackColor)
+            Assert.False(Connected(form))
+
+            Ui.Call(form, "Device_Connection")
+            Ui.Get(Of TextBox)(form, "txt_ReadDevID_ID").Text = ""
+            Ui.Click(form, "brReadDevID")
+            Assert.Equal("9ABC56781234", Ui.Get(Of TextBox)(form, "txt_ReadDevID_ID").Text)
+            Assert.True(Connected(form))
+
+            Ui.Click(form, "bt_DevInfo_ReqGPS")
+            Assert.Equal("-15", Ui.Get(Of TextBox)(form, "txtDevInfo_GPS_Altitude").Text)
 
             Ui.Click(form, "bt_DevInfo_ReqAuxData")
             Assert.Equal("131073", Ui.Get(Of TextBox)(form, "txtDevInfo_AuxData1_Val").Text)

@@ -98,6 +98,12 @@ Public Class FirmwareTests
             Assert.Equal(Color.LightGreen, Ui.Get(Of PictureBox)(form, "Pic_Led_Verify_ReadAndVerify").BackColor)
             Assert.Equal("3", Ui.Get(Of Label)(form, "lblVerifyPacket_OK_Cnt").Text)
 
+            Ui.Get(Of TextBox)(form, "txtVerify_StartFrom").Text = "2"
+            Ui.Answering(DialogResult.OK, Sub() Ui.Click(form, "btVerify"))
+            Assert.Equal(Color.LightGreen, Ui.Get(Of PictureBox)(form, "Pic_Led_Verify_ReadAndVerify").BackColor)
+            Assert.Equal("2", Ui.Get(Of Label)(form, "lblVerifyPacket_OK_Cnt").Text)
+            Ui.Get(Of TextBox)(form, "txtVerify_StartFrom").Text = ""
+
             data(290) = data(290) Xor CByte(&HFF)
             Write("RW02502410124.mot", Mot(data, &H1000))
             messages = Ui.Answering(DialogResult.OK, Sub() Ui.Click(form, "btVerify"))

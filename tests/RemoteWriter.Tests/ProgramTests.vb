@@ -71,9 +71,11 @@ Public Class ProgramTests
         File.Copy(Path.Combine(Path.GetDirectoryName(GetType(Ui).Assembly.Location), "Lang.ini"), Path.Combine(DataFolder, "Lang.ini"))
         Dim form As frmMain = Ui.StartMain()
         Dim page As TabPage = Ui.Get(Of TabPage)(form, "TPage_FW_Update")
+        Dim title As String = form.Text
 
         Ui.Answering(DialogResult.Yes, Sub() Ui.Get(Of ToolStripMenuItem)(form, "Lang1_ToolStripMenuItem").PerformClick())
         Assert.Equal("Aggiornamento Firmware", page.Text)
+        Assert.Equal(title, form.Text)
         Assert.Equal("&Esci", Ui.Get(Of ToolStripMenuItem)(form, "ExitToolStripMenuItem1").Text)
 
         Ui.Answering(DialogResult.No, Sub() Ui.Get(Of ToolStripMenuItem)(form, "Lang2_ToolStripMenuItem").PerformClick())
@@ -99,6 +101,18 @@ Public Class ProgramTests
         Dim messages = Ui.Answering(DialogResult.OK, Sub() Ui.Click(crc, "btCalcCRC"))
         Assert.Single(messages)
         Assert.Equal("", Ui.Get(Of TextBox)(crc, "txtCompleteMessage").Text)
+    End Sub
+
+    <Fact>
+    Public Sub ChrPanelFillsChrWAndConvertWhenChrRefuses()
+        Dim form As frmMain = Ui.StartMain()
+        Ui.Get(Of TextBox)(form, "txtTryChr_Num").Text = "65"
+        Ui.Click(form, "btTryChr")
+        Ui.Get(Of TextBox)(form, "txtTryChr_Num").Text = "8364"
+        Ui.Click(form, "btTryChr")
+        Assert.Equal("", Ui.Get(Of TextBox)(form, "txtTryChr1").Text)
+        Assert.Equal(ChrW(8364), Ui.Get(Of TextBox)(form, "txtTryChrW").Text)
+        Assert.Equal(ChrW(8364), Ui.Get(Of TextBox)(form, "txtTryConvertToChar").Text)
     End Sub
 
     <Fact>
@@ -129,6 +143,8 @@ Public Class ProgramTests
             Assert.Contains("NOT compatible", Ui.Answering(DialogResult.OK, Sub() Ui.Click(form, "bt_Verify_FW_Compatibility"))(0))
             Ui.Get(Of TextBox)(form, "txt_FW_Compatib_2").Text = "abc"
             Assert.Contains("not valid", Ui.Answering(DialogResult.OK, Sub() Ui.Click(form, "bt_Verify_FW_Compatibility"))(0))
+            Ui.Get(Of TextBox)(form, "txt_FW_Compatib_2").Text = "99999999999"
+            Assert.Empty(Ui.Answering(DialogResult.OK, Sub() Ui.Click(form, "bt_Verify_FW_Compatibility")))
 
             Dim name As String = "", group As String = ""
             Dim sim As Integer = 0

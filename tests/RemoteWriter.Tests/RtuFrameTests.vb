@@ -68,7 +68,20 @@ Public Class RtuFrameTests
                 reply = WithCrc(1, &H84, 2)
                 Assert.Equal(EnumMessageErrors.R_ERROR_STRUCT, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
                 Assert.Equal(EnumModbusStatus.R_ERROR_EXCEPTION, Ui.Get(Of EnumModbusStatus)(form, "ModbusRTU_Status"))
-                form.Close_Serial_Port()
+
+                ' No reply, and the port closes while the request waits: the request fails. After 5 s the
+                ' test ends the wait itself, so a request that keeps waiting fails the test.
+                reply = New Byte() {}
+                Dim ticks As Integer = 0
+                Using closer As New Timer With {.Interval = 200}
+                    AddHandler closer.Tick, Sub(s, e)
+                                                ticks += 1
+                                                If ticks = 1 Then form.Close_Serial_Port()
+                                                If ticks = 25 Then Ui.Set(form, "blnCommunicationCommitted", False)
+                                            End Sub
+                    closer.Start()
+                    Assert.Equal(EnumMessageErrors.R_ERROR_DISABLED, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
+                End Using
             End Using
         End Using
     End Sub

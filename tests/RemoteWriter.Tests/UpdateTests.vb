@@ -7,8 +7,8 @@ Public Class UpdateTests
         program.Dispose()
     End Sub
 
-    Private Shared Function CheckThroughMenu(ByVal form As frmMain) As ToolStripStatusLabel
-        Ui.Answering(DialogResult.OK, Sub()
+    Private Shared Function CheckThroughMenu(ByVal form As frmMain, Optional ByVal answer As DialogResult = DialogResult.OK) As ToolStripStatusLabel
+        Ui.Answering(answer, Sub()
                                           Ui.Get(Of ToolStripMenuItem)(form, "ChekWebUpdatesToolStripMenuItem").PerformClick()
                                           Dim watch As Stopwatch = Stopwatch.StartNew()
                                           While Not Ui.Get(Of Boolean)(form, "bln_WebUpdate_Finished") AndAlso watch.ElapsedMilliseconds < 30000
@@ -34,6 +34,15 @@ Public Class UpdateTests
 
             Assert.Equal("Update: ok, updated", status.Text)
             Assert.Contains("NEW", File.ReadAllText(local))
+
+            ' A newer setup that cannot start (a plain file here) leaves the program not updated.
+            Dim setup As String = Application.ProductName & "_99_0_0.exe"
+            ftp.Put("Setup/" & setup, "not a program")
+            Try
+                Assert.Equal("Update: not updated", CheckThroughMenu(form, DialogResult.Yes).Text)
+            Finally
+                File.Delete(Path.Combine(ProgramTests.DataFolder, "Temp", setup))
+            End Try
         End Using
         File.Delete(local)
     End Sub

@@ -30,11 +30,18 @@ Public Class WebPageTests
             Dim name As String = list.Items(i).ToString()
             Assert.Equal(CInt(New FileInfo(Path.Combine(folder, name)).Length), fat(i * 8 + 6))
         Next
-        ' Each file is "/name", a NUL, the data in 16-bit words low byte first, then two NULs.
+        ' Each file is "/name", a NUL, the data, then two NULs, in 16-bit words low byte first: byte n
+        ' of the flash stands at n Xor 1 of the image, whose start is the first file's name address.
         Dim packed As Byte() = File.ReadAllBytes(Path.Combine(Application.StartupPath, "WPages.bin"))
-        Dim first As String = list.Items(0).ToString()
-        Assert.Equal(CByte(AscW(first(0))), packed(0))
-        Assert.Equal(CByte(AscW("/"c)), packed(1))
+        Dim offset As Func(Of Integer, Integer) = Function(word) ((fat(word + 1) << 16) Or fat(word)) - ((fat(3) << 16) Or fat(2))
+        For i As Integer = 0 To 1
+            Dim name As String = "/" & Path.GetFileName(list.Items(i).ToString())
+            Dim at As Integer = offset(i * 8 + 2)
+            Assert.Equal(name & ChrW(0), String.Concat(Enumerable.Range(0, name.Length + 1).Select(Function(n) ChrW(packed((at + n) Xor 1)))))
+            Dim content As Byte() = File.ReadAllBytes(Path.Combine(folder, name.Substring(1)))
+            at = offset(i * 8 + 4)
+            Assert.Equal(content, Enumerable.Range(0, content.Length).Select(Function(n) packed((at + n) Xor 1)).ToArray())
+        Next
     End Sub
 
     <Fact>
