@@ -67,6 +67,8 @@ namespace Libraries.Tests
         ftp.Put("Boards/RWboards.txt", "[CONFIG]\nFileLevel=5\n[BOARDS]\nnew\n");
         ftp.Put("Boards/FWX.txt", "[CONFIG]\nFileLevel=4\nsame level\n");
         ftp.Put("Boards/Extra_H.txt", "[CONFIG]\nFileLevel=1\n");
+        // Listed like a board file, but its download fails: nothing may be copied from it.
+        Directory.CreateDirectory(Path.Combine(ftp.Root, "Boards", "Broken.txt"));
         Run run = Check(FtpServer.Password, new CheckForUpdatesFolder("Boards", "Boards", UpdateFileType.filesWithVersionInside, new[] { ".txt" }, false));
 
         Assert.Equal(EnumCheckStatus.completed_OK_some_updated, run.Final);
@@ -75,6 +77,7 @@ namespace Libraries.Tests
         Assert.Contains("new", File.ReadAllText(Path.Combine(local, "Boards", "RWboards.txt")));
         Assert.DoesNotContain("same level", File.ReadAllText(Path.Combine(local, "Boards", "FWX.txt")));
         Assert.True(File.Exists(Path.Combine(local, "Boards", "Extra.txt")));
+        Assert.False(File.Exists(Path.Combine(local, "Boards", "Broken.txt")));
       }
     }
 
@@ -109,12 +112,16 @@ namespace Libraries.Tests
       Assert.True((bool)Call("IsHiddenFile", "Table_H.csv"));
       Assert.False((bool)Call("IsHiddenFile", "Table.csv"));
       Assert.Equal("Table.csv", Call("RemoveAttribName", "Table_H.csv"));
+      string folder = Path.Combine(Path.GetTempPath(), "my_folder");
+      Assert.Equal(Path.Combine(folder, "Recipe.txt"), Call("removeVersionFromFileName", Path.Combine(folder, "Recipe_2_3_4.txt"), false));
 
       string text = Path.GetTempFileName();
       File.WriteAllText(text, "[OTHER]\nFileLevel=9\n[CONFIG]\n FileLevel = 7 \n");
       Assert.Equal(7, Call("getTextFileLevel", text));
       File.WriteAllText(text, "[CONFIG]\n[BOARDS]\nFileLevel=7\n");
       Assert.Equal(-1, Call("getTextFileLevel", text));
+      File.WriteAllText(text, "[CONFIG]\nFileLevel=7\t; after a tab\n");
+      Assert.Equal(7, Call("getTextFileLevel", text));
       File.WriteAllText(text, "<PLC><FileLevel level=\"12\"/></PLC>");
       Assert.Equal(12, Call("getXmlFileLevel", text));
       File.WriteAllText(text, "<Messages level=\"3\"/>");

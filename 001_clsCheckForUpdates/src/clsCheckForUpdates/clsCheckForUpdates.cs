@@ -856,6 +856,8 @@ namespace clsCheckForUpdates
           EnCheckStatus = EnumCheckStatus.error_ftp_connection;
         }
 
+        ftpClient?.Dispose();
+
         // Messaggio di fine controllo...
         onCheckingFile?.Invoke("",
                                EnCheckStatus,
@@ -1003,7 +1005,8 @@ namespace clsCheckForUpdates
 
       string extension = getMultiDottedExtension(filename);
       string nameExt = getFileNameWithoutMultiDottedExtension(filename);
-      int underscoreIndex = nameExt.IndexOf('_');
+      // The version starts at the first underscore of the file name, not of its folders.
+      int underscoreIndex = nameExt.IndexOf('_', nameExt.Length - Path.GetFileName(nameExt).Length);
 
       if (underscoreIndex >= 0)
       {
@@ -1278,6 +1281,12 @@ namespace clsCheckForUpdates
             RWLogger.LogException(ex);
           }
         }
+      }
+
+      // A failed download leaves no empty or partial file to be copied or launched.
+      if (!ret)
+      {
+        File.Delete(fileouttmp);
       }
 
       return ret;

@@ -67,11 +67,11 @@ namespace RemoteWriter.Logger
         if (category == 0)
         {
           string stackTrace = Environment.StackTrace;
-          int index = stackTrace.LastIndexOf("SNManager.Logger.Log");
+          int index = stackTrace.LastIndexOf("RemoteWriter.Logger.Logger.Log");
 
           if (index >= 0)
           {
-            index = stackTrace.IndexOf("\r\n", index);
+            index = stackTrace.IndexOf(Environment.NewLine, index);
 
             if (index >= 0)
             {

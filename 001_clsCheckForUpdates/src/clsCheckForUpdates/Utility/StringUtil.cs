@@ -125,9 +125,9 @@ namespace clsCheckForUpdates.Utility
         }
       }
 
-      if (value.Contains("/t"))
+      if (value.Contains("\t"))
       {
-        index = value.IndexOf("/t");
+        index = value.IndexOf("\t");
 
         if (index > 0)
         {
