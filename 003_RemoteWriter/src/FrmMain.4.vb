@@ -128,9 +128,9 @@ Partial Public Class frmMain
                         Case 0
                             _tmpStr1 = "NOT PRESENT"
                         Case 1
-                            _tmpStr1 = "OK, PRESENT"
+                            _tmpStr1 = "SIM NOT INSERTED"
                         Case 2
-                            _tmpStr1 = "OK, PRESENT"
+                            _tmpStr1 = "PIN REQUESTED"
                         Case Else
                             _tmpStr1 = "Undefined"
                     End Select
@@ -485,18 +485,18 @@ Partial Public Class frmMain
                         Me.txtDevInfo_GPS_Longitude.Text = _tmpStr3
 
                         _tmpStr4 = ""
-                        ' Words 44, 45 and 46 are registers 245, 246 and 247, all within the 49
+                        ' Words 43, 44 and 45 are registers 244, 245 and 246, all within the 49
                         ' registers read.
-                        _ValRead = CType(ReadVal(44), Integer)
+                        _ValRead = CType(ReadVal(43), Integer)
                         _tmpStr4 = _ValRead.ToString
                         Me.txtDevInfo_GPS_NumSat.Text = _tmpStr4
 
-                        _ValRead = CType(ReadVal(45), Integer)
+                        _ValRead = CType(ReadVal(44), Integer)
                         If _ValRead > 32767 Then _ValRead -= 65536
                         Me.txtDevInfo_GPS_Altitude.Text = _ValRead.ToString
 
                         Dim HDOPVal As Double
-                        HDOPVal = CType(ReadVal(46), Integer)
+                        HDOPVal = CType(ReadVal(45), Integer)
                         ' The register holds tenths, so a raw 12 shows as "1.2".
                         HDOPVal = HDOPVal / 10
                         Me.txtDevInfo_GPS_HDOP.Text = HDOPVal.ToString("0.0")

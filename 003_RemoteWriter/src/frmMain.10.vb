@@ -25,7 +25,7 @@ Partial Public Class frmMain
         Try
             'controllo preliminare dell'eco
             For bi = 0 To 1
-                If MessageRx(bi) <> MessageRx(bi) Then
+                If MessageRx(bi) <> MessageTx(bi) Then
                     MB_RTU_ElabReadAndWriteHoldingRegisters_Byte = False
                     Exit Function
                 End If
@@ -300,6 +300,12 @@ Partial Public Class frmMain
                     ' An exception reply is a valid answer from the device, so no further attempt
                     ' is made.
                     MB_RTU_SendRequestModbus_Byte = EnumMessageErrors.R_ERROR_STRUCT
+                    ' Exceptions 03 and 07 (a write that needs the login) and 04 keep their codes.
+                    Select Case bySerialRxMsg(iMB_StartMessage + 2)
+                        Case 3 : MB_RTU_SendRequestModbus_Byte = EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE
+                        Case 4 : MB_RTU_SendRequestModbus_Byte = EnumMessageErrors.R_EXCEP_04_SLAVE_DEVICE_FAILURE
+                        Case 7 : MB_RTU_SendRequestModbus_Byte = EnumMessageErrors.R_EXCEP_07_NEGATIVE_ACKNOLEDGE
+                    End Select
                     If FlagDiagnosticExtended >= 1 Then
                         Call LIBErrorLoggerNet2.LibErrorLogToDiskNet2.Log("MB_RTU_SendRequestModbus_Byte - ERROR EXCEPTION. [" & byException.ToString & "] [" & ModbusRTU_Exception.ToString & "]", False)
                     End If
@@ -457,12 +463,12 @@ Partial Public Class frmMain
         ' The first write is sent without a login. A negative acknowledge or illegal data value is
         ' taken as a sign that the device needs the password. In that case the write is retried
         ' once after a successful login.
-        WriteWithLogin = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+        WriteWithLogin = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
         If WriteWithLogin = EnumMessageErrors.R_EXCEP_07_NEGATIVE_ACKNOLEDGE Or WriteWithLogin = EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE Then
             'eseguo il login e rieseguo il comando
             If BoardLogin(ModbusTcpSock, DeviceBusAddress, strPassword) = EnumMessageErrors.R_ERROR_NONE Then
                 ' If the login fails, the result of the first write is returned.
-                WriteWithLogin = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+                WriteWithLogin = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
             End If
         End If
 
@@ -532,7 +538,8 @@ Partial Public Class frmMain
                 .DataBits = CShort(cboNBit.Text)
                 Select Case cboStopBit.SelectedIndex
                     Case 0
-                        .StopBits = System.IO.Ports.StopBits.None
+                        ' A serial port cannot be opened with no stop bit; "None" opens with one.
+                        .StopBits = System.IO.Ports.StopBits.One
                     Case 1
                         .StopBits = System.IO.Ports.StopBits.One
                     Case 2
@@ -708,12 +715,12 @@ Partial Public Class frmMain
                                             iRowMsgPos = 9
                                             Do While iNr_bloc > 0
                                                 If iSerialRxCnt >= iRowMsgPos + iMBfixed_len + 1 Then     'EsLen per ciclo che segue
-                                                    byRead = 2 + bySerialRxMsg(iRowMsgPos)     '(id + len + val)
+                                                    byRead = 2 + bySerialRxMsg(iRowMsgPos + iMBfixed_len)     '(id + len + val)
                                                     iRowMsgPos += byRead
                                                     iNr_bloc -= 1
                                                     iMBmsg_len += byRead
                                                     'controllo che non venga male la stima della lunghezza
-                                                    If iSerialRxCnt < iMBmsg_len Then
+                                                    If iSerialRxCnt < iMBmsg_len + iMBfixed_len Then
                                                         iMBmsg_len = 0
                                                         iNr_bloc = 0
                                                     End If

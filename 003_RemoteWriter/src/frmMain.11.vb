@@ -162,7 +162,7 @@ Partial Public Class frmMain
                     chrDelimiter = strDelimiter.ToCharArray()
                     asplits = Nothing
 
-                    Dim objReader As New System.IO.StreamReader(strFileNameFullPath)
+                    Using objReader As New System.IO.StreamReader(strFileNameFullPath)
                     Dim strLine As String
                     Dim FlagIsBoardSection As Boolean
                     Dim FlagIsBoardFound As Boolean
@@ -188,7 +188,7 @@ Partial Public Class frmMain
                             If strLine <> "" And strLine.Length >= 5 Then
                                 If strLine.Substring(0, 1) <> ";" Then
                                     'is not a comment
-                                    If strLine.Trim.Substring(0, 1) = "[" Then
+                                    If strLine.Trim.StartsWith("[") Then
                                         'new group definition
                                         strValue = strLine.Trim.ToUpper
                                         ' Only the exact header [BOARDS], trimmed and
@@ -396,6 +396,7 @@ Partial Public Class frmMain
                         End If
                     End If
 
+                    End Using
                 Catch ex As Exception
                     Log("ReadFile_RWboards. Searching in file", True)
                 End Try
@@ -456,7 +457,7 @@ Partial Public Class frmMain
                     chrDelimiter = strDelimiter.ToCharArray()
                     asplits = Nothing
 
-                    Dim objReader As New System.IO.StreamReader(strFileNameFullPath)
+                    Using objReader As New System.IO.StreamReader(strFileNameFullPath)
                     Dim FlagIsBoardSection As Boolean
                     Dim FlagIsBoardFound As Boolean
                     Dim strValueSim As String
@@ -474,7 +475,7 @@ Partial Public Class frmMain
                             If strLine <> "" And strLine.Length >= 5 Then
                                 If strLine.Substring(0, 1) <> ";" Then
                                     'is not a comment
-                                    If strLine.Trim.Substring(0, 1) = "[" Then
+                                    If strLine.Trim.StartsWith("[") Then
                                         'new group definition
                                         strValue = strLine.Trim.ToUpper
                                         ' Any header whose text after the bracket starts with
@@ -540,6 +541,7 @@ Partial Public Class frmMain
                         End If
                     End If
 
+                    End Using
                 Catch ex As Exception
                     Log("ReadFile_FW_Compatible. Searching in file", True)
                 End Try

@@ -156,6 +156,7 @@ Partial Public Class frmMain
                                 MsgBox("Read error in file !")
                                 LibErrorLoggerNet2.LibErrorLogToDiskNet2.Log("ReadFile_WebPage - ReadAllBytes.", True)
                                 ' A read error abandons packing and returns False.
+                                OutFile.Close()
                                 Return function_return
                             End Try
 

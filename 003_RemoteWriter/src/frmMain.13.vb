@@ -653,6 +653,7 @@ Partial Public Class frmMain
                                             End If
                                         ElseIf i32_Step = FIELD_LANG_POR Then
                                             ''' PROGRAMMING TRANSFER CONCLUDED WITH SUCCESS
+                                            blnVal = True
                                             Pic_Led_WP_Transfer.BackColor = ColorPassed
                                             Pic_Led_WP_Transfer.Update()
                                             ProgressBar_WebTransfer.Value = ProgressBar_WebTransfer.Maximum
@@ -689,6 +690,8 @@ Partial Public Class frmMain
             blnConnectionActive = False
         Catch ex As Exception
             LibErrorLogToDiskNet2.Log("SendFile_WebPage.", True)
+            CloseBoardConnection()
+            blnConnectionActive = False
         End Try
 
         Return (blnVal)

@@ -74,8 +74,8 @@ Partial Public Class frmMain
 
             Me.lblMessage.Text = "Open connection ..."
 
-            ' The TCP object is created for both interfaces. The failure path at the end disposes
-            ' it whichever interface is selected.
+            ' The TCP object is created for both interfaces. The failure paths dispose it
+            ' whichever interface is selected.
             PublicModbusTcpSock = New LibModbusTCP(str_ip_addr, int_port_address, 2000)
 
             If (Modbus_Interface = EnumInterface.INTERFACE_SERIALPORT) Then
@@ -84,8 +84,10 @@ Partial Public Class frmMain
                 blnSerialOpen = Open_Serial_Port()
 
                 If Not (blnSerialOpen) Then
-                    ' Exit Try jumps past the outer End Try and returns False. The failure cleanup
-                    ' and the "Connection error." message are skipped.
+                    ' Exit Try jumps past the outer End Try and returns False, after the same
+                    ' cleanup and message as the failure path at the end.
+                    PublicModbusTcpSock.Dispose()
+                    lblMessage.Text = "Connection error."
                     Exit Try
                 End If
             End If
@@ -198,6 +200,9 @@ Partial Public Class frmMain
                     txtBoardCode.Text = str_rep_id
                     strBoardFirmwareCode = str_rep_id
                     txtDevConn_BoardCode.Text = str_rep_id
+                    ' This reply has no numeric code, so no earlier board's code may select the
+                    ' family registers below.
+                    i32_Device_FW_Code = 0
 
                     blnOpenBoardConnection = True
                 Else
@@ -587,9 +592,11 @@ Partial Public Class frmMain
         Try
             blnInsert_ID_in_FW_Blocks = False
 
-            int_max_block_index = MemFwBlock.Length
+            ' MemFwBlock keeps its placeholder or an earlier file's blocks; i32NumMemBlocks counts
+            ' the blocks of the file read.
+            int_max_block_index = i32NumMemBlocks
 
-            If (int_max_block_index > 1) Then
+            If (int_max_block_index > 0) Then
                 uint64_address = CULng(STR_FW_ID_MEM_ADDR)
 
                 ' The loop does not stop at the first hit. Every block whose address range

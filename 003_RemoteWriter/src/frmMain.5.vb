@@ -343,46 +343,47 @@ Partial Public Class frmMain
 
                                                 End Try
 
-                                            Case "1"
-                                                ''IO data address: Address: bytes 2-3 : 4 hexadecimal characters
-                                                ''                 Length: 2*(BC-3)
-                                                ''                 Data:   4 characters
-                                                ''                         First paired bytes = Most Sign. Byte
-                                                ''                         Second paired bytes = Less Sign. Byte
-                                                '' Address max 0xffff
-                                                RowDataMotStrings = RigaFile.Substring(4, 4)
-                                                RigaAddrDecMemNoCmp = "&H" + RowDataMotStrings
-                                                index2 = 2
-                                            Case "2"
-                                                ''IO data address: Address: bytes 2-3-4 : 6 hexadecimal characters
-                                                ''                 Length: 2*(BC-4)
-                                                ''                 Data:    characters
-                                                ''                 First paired bytes = Most Sign. Byte
-                                                ''                 Second paired bytes = Less Sign. Byte
-                                                '' Address max 0xffffff
-                                                RowDataMotStrings = RigaFile.Substring(4, 6)
-                                                RigaAddrDecMemNoCmp = "&H" + RowDataMotStrings
-                                                index2 = 3
-                                            Case "3"
-                                                ''IO data address: Address: bytes 2-3-4-5 : 8 hexadecimal characters
-                                                ''                 Length: 2*(BC-5)
-                                                ''                 Data:    characters
-                                                ''                 First paired bytes = Most Sign. Byte
-                                                ''                 Second paired bytes = less Sign. Byte
-                                                '' Address max 0xffffffff
-                                                RowDataMotStrings = RigaFile.Substring(4, 8)
-                                                RigaAddrDecMemNoCmp = "&H" + RowDataMotStrings
-                                                ' index2 is the address size in bytes. The data loop
-                                                ' uses it to leave address and checksum out of the
-                                                ' byte count.
-                                                index2 = 4
-                                                ' Only the low 24 bits of the address (characters
-                                                ' 6-11) become the offset into byMem8MB. The top
-                                                ' byte is dropped, so records differing only in that
-                                                ' byte land on the same bytes and the later row
+                                            Case "1", "2", "3"
+                                                If Mot2_Row_char_01 = "1" Then
+                                                    ''IO data address: Address: bytes 2-3 : 4 hexadecimal characters
+                                                    ''                 Length: 2*(BC-3)
+                                                    ''                 Data:   4 characters
+                                                    ''                         First paired bytes = Most Sign. Byte
+                                                    ''                         Second paired bytes = Less Sign. Byte
+                                                    '' Address max 0xffff
+                                                    RowDataMotStrings = RigaFile.Substring(4, 4)
+                                                    RigaAddrDecMemNoCmp = "&H" + RowDataMotStrings
+                                                    index2 = 2
+                                                ElseIf Mot2_Row_char_01 = "2" Then
+                                                    ''IO data address: Address: bytes 2-3-4 : 6 hexadecimal characters
+                                                    ''                 Length: 2*(BC-4)
+                                                    ''                 Data:    characters
+                                                    ''                 First paired bytes = Most Sign. Byte
+                                                    ''                 Second paired bytes = Less Sign. Byte
+                                                    '' Address max 0xffffff
+                                                    RowDataMotStrings = RigaFile.Substring(4, 6)
+                                                    RigaAddrDecMemNoCmp = "&H" + RowDataMotStrings
+                                                    index2 = 3
+                                                Else
+                                                    ''IO data address: Address: bytes 2-3-4-5 : 8 hexadecimal characters
+                                                    ''                 Length: 2*(BC-5)
+                                                    ''                 Data:    characters
+                                                    ''                 First paired bytes = Most Sign. Byte
+                                                    ''                 Second paired bytes = less Sign. Byte
+                                                    '' Address max 0xffffffff
+                                                    RowDataMotStrings = RigaFile.Substring(4, 8)
+                                                    RigaAddrDecMemNoCmp = "&H" + RowDataMotStrings
+                                                    ' index2 is the address size in bytes. The data loop
+                                                    ' uses it to leave address and checksum out of the
+                                                    ' byte count.
+                                                    index2 = 4
+                                                End If
+                                                ' Only the low 24 bits of the address become the
+                                                ' offset into byMem8MB. The top byte of an S3
+                                                ' address is dropped, so records differing only in
+                                                ' that byte land on the same bytes and the later row
                                                 ' wins.
-                                                RowDataMotStrings = RigaFile.Substring(6, 6)
-                                                i32Mem1MB_Addr = "&H" + RowDataMotStrings
+                                                i32Mem1MB_Addr = CInt(RigaAddrDecMemNoCmp And &HFFFFFFUL)
 
                                                 ' Offsets are relative to i32_Glb_MemStartAddr_Low.
                                                 ' Address 0x00345678 with a low start of 0x340000
@@ -391,13 +392,13 @@ Partial Public Class frmMain
                                                     i32Mem1MB_Addr -= i32_Glb_MemStartAddr_Low
                                                 End If
 
-                                                ' There are count - 1 - 4 data bytes, so a count of
-                                                ' 0x15 gives 16 bytes. Data starts at character 12,
-                                                ' after "S3", two count digits and eight address
-                                                ' digits.
+                                                ' There are count - 1 - index2 data bytes, so an S3
+                                                ' count of 0x15 gives 16 bytes. Data starts after
+                                                ' the type, two count digits and the address digits:
+                                                ' at character 12 for S3.
                                                 For indexB = 1 To (RowHeader_byte_count - 1 - index2)
                                                     Try
-                                                        RowDataMotStrings = RigaFile.Substring((indexB + 5) * 2, 2)
+                                                        RowDataMotStrings = RigaFile.Substring((indexB + index2 + 1) * 2, 2)
                                                         valore8bit = "&h" + RowDataMotStrings
                                                     Catch ex As Exception
                                                         MsgBox("File Format File not valid (Conversion Error)!", MsgBoxStyle.OkOnly)

@@ -523,7 +523,8 @@ Partial Public Class frmMain
                                 Else
                                     FlgNewBlock = True
                                 End If
-                            Loop While FlgNewBlock = False And Not FlgExit And Not blnStopTx
+                            ' A block longer than 128 bytes goes on with its next frame.
+                            Loop While (FlgNewBlock = False Or blockDataToSend > 0) And Not FlgExit And Not blnStopTx
                             If FlgExit Or blnStopTx Then
                                 Exit For
                             End If

@@ -562,7 +562,10 @@ Partial Public Class frmMain
                             lblVerifyPacketCnt.Refresh()
 
                             Elapsed_Verify_Time_Update()
-                            ProgressBar_Verify.Value += 1
+                            ' A block of several messages steps the bar once a message.
+                            If ProgressBar_Verify.Maximum > ProgressBar_Verify.Value Then
+                                ProgressBar_Verify.Value += 1
+                            End If
 
                         Else
                             bError = True
@@ -571,6 +574,8 @@ Partial Public Class frmMain
                     Loop While iTotalNumBytesPacket > 0 And lb > 0 And bError = False And blnStopTx = False
                     If bError Or blnStopTx Then Exit For
                 Next
+                ' Packets that differed with "continue on errors" checked fail the verification too.
+                If iCntError > 0 Then bError = True
             End If
 
             If bError = False And blnStopTx = False Then
@@ -879,11 +884,11 @@ Partial Public Class frmMain
         Try
             ' Tries the write first. Login is attempted only when the device answers with a
             ' data-access error, and then the write is retried once.
-            RetVal = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+            RetVal = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
             ' If the login fails, the original data-access error is returned. Other errors are
             ' returned without a login attempt.
             If RetVal = EnumMessageErrors.R_ERROR_DATA_ACCESS AndAlso MB_RTU_BoardLogin(DeviceBusAddress, strPassword) = EnumMessageErrors.R_ERROR_NONE Then
-                RetVal = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+                RetVal = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
             End If
 
             ' Extended diagnostics log only the first word written along with the result.

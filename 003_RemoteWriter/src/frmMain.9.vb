@@ -86,12 +86,10 @@ Partial Public Class frmMain
             Else
                 ErrCode = errCodeLoc
             End If
-            ErrCode = errCodeLoc
         Catch exc As Exception
             strError = exc.Message
             strError = strError & " - MB_RTU_PresetHoldingRegisters"
             LibErrorLogToDiskNet2.Log(strError, True)
-            ErrCode = errCodeLoc
         End Try
 
         ' ritorno risultato lettura
@@ -900,12 +898,10 @@ Partial Public Class frmMain
             Else
                 ErrCode = errCodeLoc
             End If
-            ErrCode = errCodeLoc
         Catch exc As Exception
             strError = exc.Message
             strError = strError & " - MB_RTU_ReadAndWriteHoldingRegisters"
             LibErrorLogToDiskNet2.Log(strError, True)
-            ErrCode = errCodeLoc
         End Try
 
         ' ritorno risultato lettura

@@ -112,7 +112,8 @@ Public Class frmModScan
             ' This forces a grid rebuild on the first good reply.
             blnGridPrepare = True
 
-            Open_Connection()
+            ' A connection that does not start leaves Connect available for another try.
+            btConnect.Enabled = Not Open_Connection()
 
             btStop.Enabled = True
         Catch ex As Exception
@@ -144,7 +145,7 @@ Public Class frmModScan
             '   Imposto variabili di comunicazione 
             Dim strBoardIpAddr As String = txt_IPAddress.Text
             ' Non-numeric port or address text makes these implicit conversions throw. The Catch
-            ' below then returns False without logging.
+            ' below then logs it and returns False.
             Dim iBoardPort As Integer = txt_TcpPort.Text
             Dim shtDeviceBusAddress As Int16 = txtMBAddr.Text
             PublicModbusTcpSock = New LibModbusTCP(strBoardIpAddr, iBoardPort, 2000)
@@ -184,6 +185,7 @@ Open_Connection_Exit:
             Return blnRetVal
 
         Catch ex As Exception
+            LibErrorLogToDiskNet2.Log(ex.Message + " - Open_Connection", True)
             Return (blnRetVal)
         End Try
 
@@ -415,11 +417,11 @@ Open_Connection_Exit:
 
         Dim iResult As EnumMessageErrors = EnumMessageErrors.R_ERROR_NONE
 
-        ' One register, FirstReg, is written from w_lngWords(0). Only exception 03 or 07 triggers
-        ' the login and a single retry; any other failure is returned as it is.
+        ' NumRegs registers from FirstReg are written from w_lngWords. Only exception 03 or 07
+        ' triggers the login and a single retry; any other failure is returned as it is.
         Try
             '   first attempt to write the password into register 201
-            iResult = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+            iResult = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
 
             '   if the write fail then try to do a login and write the password
             If iResult = EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE Or _
@@ -427,7 +429,7 @@ Open_Connection_Exit:
 
                 If MB_RTU_BoardLogin(DeviceBusAddress, strPassword) = 0 Then
                     '   if preliminary login is successful then write the password
-                    iResult = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+                    iResult = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
                 End If
             End If
 
@@ -1260,6 +1262,12 @@ Open_Connection_Exit:
                     Exit Do   ' ** esco
                 ElseIf ModbusRTU_Status = EnumModbusStatus.R_ERROR_EXCEPTION Then
                     iResult = EnumMessageErrors.R_ERROR_STRUCT
+                    ' Exceptions 03 and 07 (a write that needs the login) and 04 keep their codes.
+                    Select Case bySerialRxMsg(2 + iMB_StartMessage)
+                        Case 3 : iResult = EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE
+                        Case 4 : iResult = EnumMessageErrors.R_EXCEP_04_SLAVE_DEVICE_FAILURE
+                        Case 7 : iResult = EnumMessageErrors.R_EXCEP_07_NEGATIVE_ACKNOLEDGE
+                    End Select
                     ' Byte 2 of an exception reply is the exception code, after the address and
                     ' function bytes.
                     txtMBException.Text = bySerialRxMsg(2 + iMB_StartMessage).ToString
@@ -1296,7 +1304,7 @@ Open_Connection_Exit:
         Dim iResult As EnumMessageErrors = EnumMessageErrors.R_ERROR_NONE
 
         '   first attempt to write the password into register 201
-        iResult = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+        iResult = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
 
         '   if the write fail then try to do a login and write the password
         If iResult = EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE Or _
@@ -1305,7 +1313,7 @@ Open_Connection_Exit:
             ' Same login-and-retry rule as MB_RTU_WriteWithLogin, over TCP.
             If BoardLogin(ModbusTcpSock, DeviceBusAddress, strPassword) = 0 Then
                 '   if preliminary login is successful then write the password
-                iResult = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, 1, w_lngWords)
+                iResult = ModbusTcpSock.PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
             End If
         End If
 
@@ -1516,7 +1524,8 @@ Open_Connection_Exit:
                 .DataBits = CShort(cboNBit.Text)
                 Select Case cboStopBit.SelectedIndex
                     Case 0
-                        .StopBits = System.IO.Ports.StopBits.None
+                        ' A serial port cannot be opened with no stop bit; "None" opens with one.
+                        .StopBits = System.IO.Ports.StopBits.One
                     Case 1
                         .StopBits = System.IO.Ports.StopBits.One
                     Case 2
@@ -1688,12 +1697,12 @@ Open_Connection_Exit:
                                             Do While iWordNums > 0
                                                 ' verifico se posso leggere la numera di bytes dell'object n
                                                 If iSerialRxCnt >= iNextWordIdx + iSpiaz + 1 Then
-                                                    iByteNums = 2 + bySerialRxMsg(iNextWordIdx)  ' numero di bytes dell'object n
+                                                    iByteNums = 2 + bySerialRxMsg(iNextWordIdx + iSpiaz)  ' numero di bytes dell'object n
                                                     iNextWordIdx += iByteNums     ' next word index
                                                     iWordNums -= 1                      ' decremento il numero di word
                                                     iMsgLen += iByteNums          ' counter dei bytes dello stream
                                                     '   verifico se nello stream ho tutti i bytes
-                                                    If iSerialRxCnt < iMsgLen Then
+                                                    If iSerialRxCnt < iMsgLen + iSpiaz Then
                                                         iMsgLen = 0                     ' devo ancora ricevere gli ultimi bytes
                                                         iWordNums = 0                   ' esco da questo ciclo
                                                     End If

@@ -7,7 +7,8 @@
 //             [--extended TEXT] [--regs FILE]
 //
 // --objects are the device identification objects 0, 1, 2 (object 2: characters 5-8 the firmware
-// code, 9-12 the revision); --extended is object 0x80. --base is the first register of the update
+// code, 9-12 the revision); an empty --objects makes a board without them, answering function 43
+// with exception 1; --extended is object 0x80. --base is the first register of the update
 // commands (RWboards.txt column 5); the web-page commands sit on 62000, and --web-address is the
 // flash address of the web data area (default 0x20300).
 // Update commands (register numbers as the program numbers them, B = base): B+1/B+11 enable and
@@ -191,7 +192,7 @@ public class Board
   private byte[] Identification(byte[] pdu)
   {
     var objects = new List<KeyValuePair<byte, string>>();
-    if (pdu[1] != 14) return ExceptionReply(43, 1);
+    if (pdu[1] != 14 || Objects.Length == 0) return ExceptionReply(43, 1);
     if (pdu[2] == 1)
     {
       for (int i = 0; i < Objects.Length; i++) objects.Add(new KeyValuePair<byte, string>((byte)i, Objects[i]));
@@ -361,7 +362,7 @@ public class Board
         case "--port": port = int.Parse(args[i + 1]); break;
         case "--rtu": rtu = args[i + 1]; break;
         case "--bus": board.Bus = byte.Parse(args[i + 1]); break;
-        case "--objects": board.Objects = args[i + 1].Split('|'); break;
+        case "--objects": board.Objects = args[i + 1].Length == 0 ? new string[0] : args[i + 1].Split('|'); break;
         case "--extended": board.Extended = args[i + 1]; break;
         case "--regs": board.LoadRegisters(args[i + 1]); break;
         case "--base": board.Base = int.Parse(args[i + 1]); break;

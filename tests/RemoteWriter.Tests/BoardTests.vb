@@ -50,6 +50,16 @@ Public Class BoardTests
             board.Dispose()
             Ui.Call(form, "Device_Connection")
             Assert.False(Connected(form))
+
+            ' A board without device identification answers Report Slave ID: no code of the board
+            ' before may select the family panels.
+            Using other As New BoardProcess(Registers, objects:="")
+                Ui.Get(Of TextBox)(form, "txt_TcpPort").Text = other.Port.ToString()
+                Ui.Call(form, "Device_Connection")
+                Assert.True(Connected(form))
+                Assert.Equal(0, Ui.Get(Of Integer)(form, "i32_Device_FW_Code"))
+                Assert.False(Ui.Get(Of Panel)(form, "Panel_Rewind_DevInfo").Visible)
+            End Using
         End Using
     End Sub
 
@@ -62,6 +72,12 @@ Public Class BoardTests
             Assert.True(Connected(form))
             Assert.Equal("9ABC56781234", Ui.Get(Of TextBox)(form, "txtIdCode").Text)
             Assert.Equal(241, Ui.Get(Of Integer)(form, "i32_Device_FW_Code"))
+
+            Dim words As Integer() = {11, 12}
+            Assert.Equal(Of Object)(EnumMessageErrors.R_ERROR_NONE, Ui.Call(form, "MB_IntSel_WriteWithLogin", EnumInterface.INTERFACE_SERIALPORT, Nothing, 1S, "", 20S, 2S, words))
+            words = New Integer(1) {}
+            Assert.Equal(EnumMessageErrors.R_ERROR_NONE, form.MB_IntSel_ReadHoldingRegisters(EnumInterface.INTERFACE_SERIALPORT, 1, 20, 2, words))
+            Assert.Equal({11, 12}, words)
         End Using
     End Sub
 
@@ -75,15 +91,20 @@ Public Class BoardTests
             Dim words As Integer() = New Integer(0) {}
             Using client As New LibModbusTCP("127.0.0.1", board.Port, 2000)
                 Assert.Equal(EnumMessageErrors.R_ERROR_NONE, client.ReadHoldingRegisters(1, 1002, 1, words))
+                Assert.Equal(77, words(0))
+
+                ' The write with login writes all the registers it is given.
+                Assert.Equal(Of Object)(EnumMessageErrors.R_ERROR_NONE, Ui.Call(form, "MB_IntSel_WriteWithLogin", EnumInterface.INTERFACE_ETHERNET, client, 1S, "", 20S, 2S, New Integer() {11, 12}))
+                Assert.Equal(EnumMessageErrors.R_ERROR_NONE, client.ReadHoldingRegisters(1, 20, 2, words))
             End Using
-            Assert.Equal(77, words(0))
+            Assert.Equal({11, 12}, words)
         End Using
     End Sub
 
     <Fact>
     Public Sub ReadIdAndAuxDataFillTheirFields()
-        ' GPS status words 201 and 203 set; the altitude, wire address 245, is the stand-in's 246.
-        Using board As New BoardProcess(Registers & "I 201 1" & vbLf & "I 203 1" & vbLf & "I 246 65521" & vbLf)
+        ' GPS status words 201 and 203 set, satellites 244, altitude 245 and HDOP 246; SIM info 330.
+        Using board As New BoardProcess(Registers & "I 201 1" & vbLf & "I 203 1" & vbLf & "I 244 7" & vbLf & "I 245 65521" & vbLf & "I 246 12" & vbLf & "I 330 1" & vbLf)
             Dim form As frmMain = Start(board, False)
             Ui.Click(form, "brReadDevID")
             Assert.Contains("RW02502410123", Ui.Get(Of TextBox)(form, "txt_ReadDevID_BoardType").Text)
@@ -98,7 +119,13 @@ Public Class BoardTests
             Assert.True(Connected(form))
 
             Ui.Click(form, "bt_DevInfo_ReqGPS")
+            Assert.Equal("7", Ui.Get(Of TextBox)(form, "txtDevInfo_GPS_NumSat").Text)
             Assert.Equal("-15", Ui.Get(Of TextBox)(form, "txtDevInfo_GPS_Altitude").Text)
+            Assert.Equal(1.2.ToString("0.0"), Ui.Get(Of TextBox)(form, "txtDevInfo_GPS_HDOP").Text)
+
+            ' Revision 123 is older than the SIM error register, so the SIM info word gives the status.
+            Ui.Click(form, "bt_DevInfo_ReqModemSIM")
+            Assert.Equal("SIM NOT INSERTED", Ui.Get(Of TextBox)(form, "txtDevInfo_SIM_Status").Text)
 
             Ui.Click(form, "bt_DevInfo_ReqAuxData")
             Assert.Equal("131073", Ui.Get(Of TextBox)(form, "txtDevInfo_AuxData1_Val").Text)

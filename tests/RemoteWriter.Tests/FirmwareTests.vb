@@ -17,14 +17,15 @@ Public Class FirmwareTests
         File.Delete(Path.Combine(ProgramTests.DataFolder, "Boards", "RWboards.txt"))
     End Sub
 
-    ''' <summary>An S-record file: S0 header, S3 records of 16 bytes from address, S7 end.</summary>
-    Public Shared Function Mot(ByVal data As Byte(), ByVal address As UInteger) As String
+    ''' <summary>An S-record file: S0 header, S3 (or S2, S1) records of 16 bytes from address, S7 end.</summary>
+    Public Shared Function Mot(ByVal data As Byte(), ByVal address As UInteger, Optional ByVal type As Char = "3"c) As String
         Dim lines As New List(Of String) From {Record("0"c, New Byte() {0, 0, &H48, &H44, &H52})}
+        Dim addressBytes As Integer = AscW(type) - AscW("0"c) + 1
         For i As Integer = 0 To data.Length - 1 Step 16
             Dim at As UInteger = address + CUInt(i)
             Dim body As Byte() = New Byte() {CByte(at >> 24), CByte((at >> 16) And &HFF), CByte((at >> 8) And &HFF), CByte(at And &HFF)} _
-                .Concat(data.Skip(i).Take(16)).ToArray()
-            lines.Add(Record("3"c, body))
+                .Skip(4 - addressBytes).Concat(data.Skip(i).Take(16)).ToArray()
+            lines.Add(Record(type, body))
         Next
         lines.Add(Record("7"c, New Byte() {0, 0, 0, 0}))
         Return String.Join(vbLf, lines) & vbLf
@@ -64,6 +65,11 @@ Public Class FirmwareTests
         Assert.Equal(&H10FFUL, blocks(1).ui64MemEndAddr)
         Assert.Equal(data(128), blocks(1).byMemVal(0))
         Assert.Equal(CByte(&HFF), blocks(1).byMemVal(127))
+
+        ' S2 records (24-bit addresses) fill the same blocks.
+        Assert.True(CBool(Ui.Call(form, "ReadFileMOT", Write("RW02502410124.mot", Mot(data, &H1000, "2"c)))))
+        Assert.Equal(2, Ui.Get(Of Integer)(form, "i32NumMemBlocks"))
+        Assert.Equal(data(128), DirectCast(Ui.Get(form, "MemFwBlock"), clsBlockFW())(1).byMemVal(0))
 
         Dim motx As String = Write("RW02502410124.motx", "[HEADER]" & vbLf & "FORMAT=1" & vbLf & "ALGORITHM=0" & vbLf & "ID=ABC" & vbLf & "[DATA]" & vbLf & Mot(data, &H1000))
         Assert.Empty(Ui.Answering(DialogResult.OK, Sub() Assert.True(CBool(Ui.Call(form, "ReadFileMOT", motx)))))
@@ -110,6 +116,30 @@ Public Class FirmwareTests
             Assert.Contains("Verification failed: firmware is different !.", messages)
             Assert.Equal(Color.Red, Ui.Get(Of PictureBox)(form, "Pic_Led_Verify_ReadAndVerify").BackColor)
             Assert.Equal("2", Ui.Get(Of Label)(form, "lblVerifyPacket_OK_Cnt").Text)
+
+            ' Going on after the difference still ends as not verified.
+            Ui.Get(Of CheckBox)(form, "chkVerifyContinueOnErrors").Checked = True
+            Ui.Answering(DialogResult.OK, Sub() Ui.Click(form, "btVerify"))
+            Assert.Equal(Color.Red, Ui.Get(Of PictureBox)(form, "Pic_Led_Verify_ReadAndVerify").BackColor)
+            Assert.Equal("1", Ui.Get(Of Label)(form, "lblVerifyPacket_Err_Cnt").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConnectingARewind1BoardWritesItsIdIntoASingleBlockFirmware()
+        File.WriteAllText(Path.Combine(ProgramTests.DataFolder, "Boards", "RWboards.txt"),
+            "[BOARDS]" & vbLf & "200,0,9999,REWIND1,1,10000,0,1,1,0,1,1,0,9999,FFF00000" & vbLf)
+        Using board As New BoardProcess("I 108 4660" & vbLf & "I 109 22136" & vbLf & "I 110 39612" & vbLf, "DalveRo|REWIND1|RW02502000123")
+            ProgramTests.Settings(Sub(s) s.KeyDev1_GatewayTcpPort = board.Port)
+            Dim form As frmMain = Ui.StartMain()
+            Assert.True(CBool(Ui.Call(form, "ReadFileMOT", Write("RW02502000124.mot", Mot(Bytes(16, 5), &HFFF01200UI)))))
+            Ui.Call(form, "Device_Connection")
+
+            ' The ID address &HFFF01204 is byte 4 of the only block: six ID bytes, length 6, checksum.
+            Dim block As Byte() = DirectCast(Ui.Get(form, "MemFwBlock"), clsBlockFW())(0).byMemVal
+            Assert.Equal(DirectCast(Ui.Get(form, "by_ID_Device"), Byte()), block.Skip(4).Take(6).ToArray())
+            Assert.Equal(6, block(10))
+            Assert.Equal(0, block.Skip(4).Take(8).Sum(Function(b) CInt(b)) And &HFF)
         End Using
     End Sub
 End Class

@@ -133,7 +133,7 @@ Public Class ProgramTests
     Public Sub FirmwareCompatibilityFollowsTheGroupsOfFwx()
         Directory.CreateDirectory(Path.Combine(DataFolder, "Boards"))
         File.WriteAllText(Path.Combine(DataFolder, "Boards", "FWX.txt"),
-            "; code, name, code to simulate" & vbLf & "[BOARDS_A]" & vbLf & "231,GC315,231" & vbLf & "353,GC353,231" & vbLf & "[BOARDS_B]" & vbLf & "241,REWIND2,241" & vbLf)
+            "; code, name, code to simulate" & vbLf & "[BOARDS_A]" & vbLf & "      " & vbLf & "231,GC315,231" & vbLf & "353,GC353,231" & vbLf & "[BOARDS_B]" & vbLf & "241,REWIND2,241" & vbLf)
         Try
             Dim form As frmMain = Ui.StartMain()
             Ui.Get(Of TextBox)(form, "txt_FW_Compatib_1").Text = "353"
@@ -161,7 +161,7 @@ Public Class ProgramTests
     Public Sub BoardsFileLookupReturnsFoundMissingAndUnknown()
         Dim boards As String = Path.Combine(DataFolder, "Boards", "RWboards.txt")
         Directory.CreateDirectory(Path.GetDirectoryName(boards))
-        File.WriteAllText(boards, "; columns" & vbLf & "[OTHER]" & vbLf & "500,0,9999,X,1,1,0,1,1,0" & vbLf & "[BOARDS]" & vbLf & "241,0,100,REWIND2,1,10000,0,1,2,0,3,4,0,9999,8001A000" & vbLf)
+        File.WriteAllText(boards, "; columns" & vbLf & "[OTHER]" & vbLf & "500,0,9999,X,1,1,0,1,1,0" & vbLf & "[BOARDS]" & vbLf & vbTab & "     " & vbLf & "241,0,100,REWIND2,1,10000,0,1,2,0,3,4,0,9999,8001A000" & vbLf)
         Try
             Dim form As frmMain = Ui.StartMain()
             Dim args As Object() = {241, 50, "", 0, 0, 0, 0, 0, 0, 0, 0, False, 0UL, 0}

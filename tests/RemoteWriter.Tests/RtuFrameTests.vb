@@ -29,14 +29,10 @@ Public Class RtuFrameTests
                 Dim reply As Byte() = Nothing
                 Dim responder As New Threading.Thread(
                     Sub()
-                        Dim request As Byte() = New Byte(7) {}
+                        Dim request As Byte() = New Byte(299) {}
                         Try
                             While True
-                                Dim done As Integer = 0
-                                While done < 8
-                                    done += boardEnd.Read(request, done, 8 - done)
-                                End While
-                                boardEnd.Write(reply, 0, reply.Length)
+                                If boardEnd.Read(request, 0, request.Length) > 0 Then boardEnd.Write(reply, 0, reply.Length)
                             End While
                         Catch ex As Exception
                         End Try
@@ -48,6 +44,7 @@ Public Class RtuFrameTests
                                           s.KeyDev1_SerialPort_COM = pair.ProgramEnd
                                       End Sub)
                 Dim form As frmMain = Ui.StartMain()
+                Ui.Get(Of ComboBox)(form, "cboStopBit").SelectedIndex = 0
                 Assert.True(form.Open_Serial_Port())
                 Ui.Set(form, "blnCommunicationCommitted", True)
                 Dim words As Integer() = New Integer(3) {}
@@ -68,6 +65,29 @@ Public Class RtuFrameTests
                 reply = WithCrc(1, &H84, 2)
                 Assert.Equal(EnumMessageErrors.R_ERROR_STRUCT, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
                 Assert.Equal(EnumModbusStatus.R_ERROR_EXCEPTION, Ui.Get(Of EnumModbusStatus)(form, "ModbusRTU_Status"))
+
+                ' Exception 03, as a write that needs the login gets, keeps its code.
+                reply = WithCrc(1, &H84, 3)
+                Assert.Equal(EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE, form.MB_RTU_ReadInputRegisters(1, 108, 1, words))
+
+                ' A write answered with another register, and a read-and-write whose words do not fit,
+                ' fail; so does a bus address past 255, which sends nothing.
+                reply = WithCrc(1, 6, 0, 99, 0, 5)
+                Assert.Equal(EnumMessageErrors.R_ERROR_ELAB_RX, form.MB_RTU_PresetHoldingRegisters(1, 11, 1, New Integer() {5}))
+                reply = WithCrc(1, 23, 4, 0, 1, 0, 2)
+                Assert.Equal(EnumMessageErrors.R_ERROR_ELAB_RX, form.MB_RTU_ReadAndWriteHoldingRegisters(1, 11, 1, New Integer() {5}, 21, 1, New Integer(0) {}))
+                Assert.Equal(EnumMessageErrors.R_ERROR_TIMEOUT, form.MB_RTU_PresetHoldingRegisters(300, 11, 1, New Integer() {5}))
+                Assert.Equal(EnumMessageErrors.R_ERROR_TIMEOUT, form.MB_RTU_ReadAndWriteHoldingRegisters(300, 11, 1, New Integer() {5}, 21, 1, words))
+
+                ' The Modbus Interrogation window keeps exception 07 too.
+                Dim scan As New frmModScan()
+                scan.Show()
+                Ui.Get(Of ComboBox)(scan, "cboCOMPorts").Text = pair.ProgramEnd
+                Assert.True(scan.Open_Serial_Port())
+                Ui.Set(scan, "blnCommunicationCommitted", True)
+                reply = WithCrc(1, &H86, 7)
+                Assert.Equal(EnumMessageErrors.R_EXCEP_07_NEGATIVE_ACKNOLEDGE, scan.MB_RTU_PresetHoldingRegisters(1, 11, 1, New Integer() {5}))
+                scan.Close_Serial_Port()
 
                 ' No reply, and the port closes while the request waits: the request fails. After 5 s the
                 ' test ends the wait itself, so a request that keeps waiting fails the test.
