@@ -354,7 +354,7 @@ Partial Public Class frmMain
             iVal_Crc = 65535
             For i = 1 To strBuffer.Length
 
-                iDato = Asc(strBuffer.Substring(i - 1, 1))
+                iDato = AscW(strBuffer.Substring(i - 1, 1))
                 iVal_Crc = iVal_Crc Xor iDato
                 iVal_Crc = iVal_Crc And 65535
                 j = 0

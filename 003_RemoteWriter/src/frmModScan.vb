@@ -500,7 +500,7 @@ Open_Connection_Exit:
                                                   ByVal NumberOfRegisters As Short, _
                                                   ByRef Words() As Integer) As EnumMessageErrors
 
-        Dim iResult As EnumMessageErrors = EnumMessageErrors.R_ERROR_NONE
+        Dim iResult As EnumMessageErrors = EnumMessageErrors.R_ERROR_TIMEOUT
 
         Try
             Dim iReturn As EnumMessageErrors = EnumMessageErrors.R_ERROR_TIMEOUT
@@ -597,7 +597,7 @@ Open_Connection_Exit:
             For iScan = 0 To 3    ' check ADDR CODE REGADDR
                 strModValue = Mid(MessageTx, iScan + 1, 1)
                 If strModValue = "" Or strModValue Is Nothing Then strModValue = "0"
-                byModExpected = CByte(Asc(strModValue))
+                byModExpected = CByte(AscW(strModValue))
                 If MessageRx(iScan) <> byModExpected Then
                     blnCommValid = False
                 End If
@@ -994,7 +994,7 @@ Open_Connection_Exit:
                                                     ByVal ReadFirstRegister As Integer,
                                                     ByVal ReadNumberOfRegisters As Short,
                                                     ByRef Read_Words() As Integer) As EnumMessageErrors
-        Dim iResult As EnumMessageErrors = EnumMessageErrors.R_ERROR_NONE
+        Dim iResult As EnumMessageErrors = EnumMessageErrors.R_ERROR_TIMEOUT
 
         Try
             Dim iReturn As EnumMessageErrors = EnumMessageErrors.R_ERROR_TIMEOUT
@@ -1085,7 +1085,7 @@ Open_Connection_Exit:
             For iScan = 0 To 1    ' check ADDR CODE
                 strModValue = Mid(MessageTx, iScan + 1, 1)
                 If strModValue = "" Or strModValue Is Nothing Then strModValue = "0"
-                byModExpected = CByte(Asc(strModValue))
+                byModExpected = CByte(AscW(strModValue))
                 If MessageRx(iScan) <> byModExpected Then
                     blnCommValid = False : Exit For
                 End If
