@@ -882,12 +882,12 @@ Partial Public Class frmMain
         Dim RetVal As EnumMessageErrors = EnumMessageErrors.R_ERROR_NONE
 
         Try
-            ' Tries the write first. Login is attempted only when the device answers with a
-            ' data-access error, and then the write is retried once.
+            ' Tries the write first. Login is attempted only when the device answers with
+            ' exception 03 or 07, as over TCP, and then the write is retried once.
             RetVal = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
-            ' If the login fails, the original data-access error is returned. Other errors are
-            ' returned without a login attempt.
-            If RetVal = EnumMessageErrors.R_ERROR_DATA_ACCESS AndAlso MB_RTU_BoardLogin(DeviceBusAddress, strPassword) = EnumMessageErrors.R_ERROR_NONE Then
+            ' If the login fails, the original exception is returned. Other errors are returned
+            ' without a login attempt.
+            If (RetVal = EnumMessageErrors.R_EXCEP_03_ILLEGAL_DATA_VALUE Or RetVal = EnumMessageErrors.R_EXCEP_07_NEGATIVE_ACKNOLEDGE) AndAlso MB_RTU_BoardLogin(DeviceBusAddress, strPassword) = EnumMessageErrors.R_ERROR_NONE Then
                 RetVal = MB_RTU_PresetHoldingRegisters(DeviceBusAddress, FirstReg, NumRegs, w_lngWords)
             End If
 

@@ -27,12 +27,16 @@ Public Class RtuFrameTests
         Using pair As New BoardProcess("", serial:=True, startBoard:=False)
             Using boardEnd As New FileStream(pair.BoardEnd, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
                 Dim reply As Byte() = Nothing
+                Dim replies As New Queue(Of Byte())
                 Dim responder As New Threading.Thread(
                     Sub()
                         Dim request As Byte() = New Byte(299) {}
                         Try
                             While True
-                                If boardEnd.Read(request, 0, request.Length) > 0 Then boardEnd.Write(reply, 0, reply.Length)
+                                If boardEnd.Read(request, 0, request.Length) > 0 Then
+                                    Dim answer As Byte() = If(replies.Count > 0, replies.Dequeue(), reply)
+                                    boardEnd.Write(answer, 0, answer.Length)
+                                End If
                             End While
                         Catch ex As Exception
                         End Try
@@ -78,6 +82,12 @@ Public Class RtuFrameTests
                 Assert.Equal(EnumMessageErrors.R_ERROR_ELAB_RX, form.MB_RTU_ReadAndWriteHoldingRegisters(1, 11, 1, New Integer() {5}, 21, 1, New Integer(0) {}))
                 Assert.Equal(EnumMessageErrors.R_ERROR_TIMEOUT, form.MB_RTU_PresetHoldingRegisters(300, 11, 1, New Integer() {5}))
                 Assert.Equal(EnumMessageErrors.R_ERROR_TIMEOUT, form.MB_RTU_ReadAndWriteHoldingRegisters(300, 11, 1, New Integer() {5}, 21, 1, words))
+
+                ' A write refused with exception 03 logs in and is written again.
+                replies.Enqueue(WithCrc(1, &H86, 3))
+                replies.Enqueue(WithCrc(1, 16, 0, 200, 0, 4))
+                replies.Enqueue(WithCrc(1, 6, 0, 10, 0, 5))
+                Assert.Equal(Of Object)(EnumMessageErrors.R_ERROR_NONE, Ui.Call(form, "MB_RTU_WriteWithLogin", 1S, "pw", 11S, 1S, New Integer() {5}))
 
                 ' The Modbus Interrogation window keeps exception 07 too.
                 Dim scan As New frmModScan()
