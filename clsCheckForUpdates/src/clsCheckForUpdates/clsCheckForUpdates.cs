@@ -347,11 +347,11 @@ namespace clsCheckForUpdates
     public delegate void CheckingFileEventHandler(string fileName, EnumCheckStatus En_CheckStatus, string str_ErrorMessage);
     public event CheckingFileEventHandler onCheckingFile;
 
-    public delegate void SomethingUpdatedEventHandler(List<string> untatedfileNames);
+    public delegate void SomethingUpdatedEventHandler(List<string> updatedFileNames);
     public event SomethingUpdatedEventHandler onSomethingUpdated;
 
-    public delegate void NewProgramVersionEvantHandler(string fileName);
-    public event NewProgramVersionEvantHandler onNewProgramVersion;
+    public delegate void NewProgramVersionEventHandler(string fileName);
+    public event NewProgramVersionEventHandler onNewProgramVersion;
 
     #endregion [EVENTS]
 
@@ -453,8 +453,7 @@ namespace clsCheckForUpdates
         List<string> updatedFiles = new List<string>();
 
         // Verifica exe attuale
-        var EntryAssembly = Assembly.GetEntryAssembly();
-        var VersionInfo = EntryAssembly.GetName().Version;
+        var programVersion = Assembly.GetEntryAssembly().GetName().Version;
 
         // Verifica inizialmente assenza directory temporanea
         // In caso di assenza la crea
@@ -472,9 +471,9 @@ namespace clsCheckForUpdates
           {
             foreach (FileInfo file in tempFolder.GetFiles(ext))
             {
-              var Version = getVersionFromFileName(file.Name);
+              var fileVersion = getVersionFromFileName(file.Name);
 
-              if (Version <= VersionInfo)
+              if (fileVersion <= programVersion)
               {
                 try
                 {
@@ -570,7 +569,7 @@ namespace clsCheckForUpdates
                         mustDownload = false;
                         ftpFileVersion = getVersionFromFileName(tFileName);
 
-                        if (ftpFileVersion > VersionInfo)
+                        if (ftpFileVersion > programVersion)
                         {
                           mustDownload = true;
                         }
@@ -589,12 +588,12 @@ namespace clsCheckForUpdates
                         mustDownload = false;
                         ftpFileVersion = getVersionFromFileName(tFileName);
 
-                        if ((ftpFileVersion.Major == VersionInfo.Major) &&
-                            (ftpFileVersion.Minor == VersionInfo.Minor) &&
-                            (ftpFileVersion.Build == VersionInfo.Build))
+                        if ((ftpFileVersion.Major == programVersion.Major) &&
+                            (ftpFileVersion.Minor == programVersion.Minor) &&
+                            (ftpFileVersion.Build == programVersion.Build))
                         {
                           mustDownload = true;
-                        } // if ((ftpFileVersion.Major == VersionInfo.Major)...
+                        } // if ((ftpFileVersion.Major == programVersion.Major)...
                       }
                     }
 
@@ -619,10 +618,10 @@ namespace clsCheckForUpdates
                                              str_ErrorMessage);
 
                       // ...Se non c'e' lo scarico direttamente...
-                      bool ret = getFile(ftpClient,
-                                         tFolder.remoteFolder.Trim(),
-                                         tFileName,
-                                         locInfo.temporaryFolder).Result;
+                      getFile(ftpClient,
+                              tFolder.remoteFolder.Trim(),
+                              tFileName,
+                              locInfo.temporaryFolder).Wait();
 
                       if (locUpdateThreadStopRequest)
                       {
@@ -662,7 +661,6 @@ namespace clsCheckForUpdates
                           // rimuovo sempre la versione dal path del file locale.
                           localFilePath = removeVersionFromFileName(localFilePath, false);
 
-                          canUpgrade = true;
                           canUpgrade = true;
 
                           // if the local file already exists, check whether file level is the same
@@ -1127,21 +1125,21 @@ namespace clsCheckForUpdates
       return -1;
     }
 
-    private async Task<FtpClient> connect(string ftpHhost, string userName, string password)
+    private async Task<FtpClient> connect(string ftpHost, string userName, string password)
     {
-      var client = new FtpClient(ftpHhost);
+      var client = new FtpClient(ftpHost);
       client.Credentials = new System.Net.NetworkCredential(userName, password);
 
       using (var cancellationTokenSource = new CancellationTokenSource())
       {
         try
         {
-          using (var cancelTask = client.ConnectAsync(cancellationTokenSource.Token))
+          using (var connectTask = client.ConnectAsync(cancellationTokenSource.Token))
           {
             // Forzo la chiusura in caso.
             while (true)
             {
-              if ((cancelTask.IsCompleted) || (cancelTask.IsCanceled))
+              if ((connectTask.IsCompleted) || (connectTask.IsCanceled))
               {
                 break;
               }
@@ -1151,8 +1149,8 @@ namespace clsCheckForUpdates
               }
             }
 
-            if (!cancelTask.IsCanceled)
-            { await cancelTask; }
+            if (!connectTask.IsCanceled)
+            { await connectTask; }
           }
         }
         catch (Exception ex)
@@ -1180,18 +1178,18 @@ namespace clsCheckForUpdates
         return files;
       }
 
-      FtpListItem[] filess = null;
+      FtpListItem[] listing = null;
 
       using (var cancellationTokenSource = new CancellationTokenSource())
       {
         try
         {
-          using (var cancelTask = ftpClient.GetListingAsync(ftpFolder, cancellationTokenSource.Token))
+          using (var listingTask = ftpClient.GetListingAsync(ftpFolder, cancellationTokenSource.Token))
           {
             // Forzo la chiusura in caso.
             while (true)
             {
-              if ((cancelTask.IsCompleted) || (cancelTask.IsCanceled))
+              if ((listingTask.IsCompleted) || (listingTask.IsCanceled))
               {
                 break;
               }
@@ -1201,9 +1199,9 @@ namespace clsCheckForUpdates
               }
             }
 
-            if (!cancelTask.IsCanceled)
+            if (!listingTask.IsCanceled)
             {
-              filess = await cancelTask;
+              listing = await listingTask;
             }
           }
         }
@@ -1213,9 +1211,9 @@ namespace clsCheckForUpdates
         }
       }
 
-      if (filess != null)
+      if (listing != null)
       {
-        foreach (FtpListItem file in filess)
+        foreach (FtpListItem file in listing)
         {
           foreach (string ext in fileExtensions)
           {
@@ -1255,12 +1253,12 @@ namespace clsCheckForUpdates
           {
             string inFileName = ftpFolder + "/" + filename;
 
-            using (var cancelTask = ftpClient.DownloadAsync(fs, inFileName, 0, null, cancellationTokenSource.Token))
+            using (var downloadTask = ftpClient.DownloadAsync(fs, inFileName, 0, null, cancellationTokenSource.Token))
             {
               // Forzo la chiusura in caso.
               while (true)
               {
-                if ((cancelTask.IsCompleted) || (cancelTask.IsCanceled))
+                if ((downloadTask.IsCompleted) || (downloadTask.IsCanceled))
                 {
                   break;
                 }
@@ -1270,9 +1268,9 @@ namespace clsCheckForUpdates
                 }
               }
 
-              if (!cancelTask.IsCanceled)
+              if (!downloadTask.IsCanceled)
               {
-                ret = await cancelTask;
+                ret = await downloadTask;
               }
             }
           }
@@ -1307,7 +1305,7 @@ namespace clsCheckForUpdates
 
       if (i_Len > 2)
       {
-        if (string.Compare(str_FilenameNoExt.Substring(i_Len - 2, 2).ToUpper(), "_H", true) == 0)
+        if (string.Compare(str_FilenameNoExt.Substring(i_Len - 2, 2), "_H", true) == 0)
         {
           b_ReturnValue = true;
         }
@@ -1336,7 +1334,7 @@ namespace clsCheckForUpdates
         if (i_Len > 2)
         {
           // Delete "_H" from the file path
-          if (string.Compare(str_FilenameNoExt.Substring(i_Len - 2, 2).ToUpper(), "_H", true) == 0)
+          if (string.Compare(str_FilenameNoExt.Substring(i_Len - 2, 2), "_H", true) == 0)
           {
             str_ReturnValue = str_FilenameNoExt.Substring(0, i_Len - 2) + str_FileExt;
           }
