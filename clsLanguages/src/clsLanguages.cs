@@ -15,7 +15,7 @@ namespace clsLanguages
 
 		public Dictionary<string, string> m_Dict ;
 
-		private	int			m_intCurrentLanguegeID ;
+		private	int			m_intCurrentLanguageID ;
 		private	int 		m_intNumLanguages ;
 		private string		m_strFileName ;
 		private bool        blnMemoNotFound ;
@@ -141,13 +141,12 @@ namespace clsLanguages
 					}
 		
 					//... recursively call myself for each control
-					int i5 ;
+					int i ;
 					// Each child starts from its own parent's path, since strings are passed by
 					// value.
-					for ( i5 = 0 ; i5 <= objControl.Controls.Count - 1; i5 ++) 
+					for ( i = 0 ; i <= objControl.Controls.Count - 1; i ++) 
 					{
-						Control cnt = objControl.Controls[i5] ;
-						string s = cnt.Name ;
+						Control cnt = objControl.Controls[i] ;
 						ScanControls(cnt, iLevel, WinControlContainer) ;
 					}
 				}
@@ -165,16 +164,16 @@ namespace clsLanguages
 								}
 								WinControlContainer += objControl.Name ;
 					
-								for ( int i5=0; i5 <= objCtrl.ColumnCount - 1; i5 ++ ) 
+								for ( int i=0; i <= objCtrl.ColumnCount - 1; i ++ ) 
 								{
 									// Grid headers are keyed by column index, e.g. column 2 of
 									// "frm.dgv" is "FRM.DGV.2", so reordering columns changes
 									// their keys.
-									strDictionaryField = (WinControlContainer + "." + i5.ToString()).ToUpper() ;
+									strDictionaryField = (WinControlContainer + "." + i.ToString()).ToUpper() ;
                                     if (m_Dict.ContainsKey(strDictionaryField))
 									{
                                         mytext = m_Dict[strDictionaryField];
-										objCtrl.Columns[i5].HeaderText = mytext;
+										objCtrl.Columns[i].HeaderText = mytext;
 									}
 								}
 							}
@@ -196,13 +195,13 @@ namespace clsLanguages
 
 								// Top menu items use "MENU.i" and their drop-down entries
 								// "MENU.i.j"; only one submenu level is translated.
-								for ( int i5=0; i5 <= objCtrl.Items.Count - 1; i5 ++ ) 
+								for ( int i=0; i <= objCtrl.Items.Count - 1; i ++ ) 
 								{
-									strDictionaryField = (WinControlContainer + "." + i5.ToString()).ToUpper() ;
+									strDictionaryField = (WinControlContainer + "." + i.ToString()).ToUpper() ;
                                     if (m_Dict.ContainsKey(strDictionaryField))
 									{
                                         mytext = m_Dict[strDictionaryField];
-										objCtrl.Items[i5].Text = mytext;
+										objCtrl.Items[i].Text = mytext;
 									}
 									else
 									{
@@ -216,20 +215,20 @@ namespace clsLanguages
 									{
 										// A top item that is not a ToolStripMenuItem makes this
 										// cast throw; it is logged and the next item goes on.
-										ToolStripMenuItem objItem = (ToolStripMenuItem)objCtrl.Items[i5];
+										ToolStripMenuItem objItem = (ToolStripMenuItem)objCtrl.Items[i];
 										if (objItem.DropDownItems.Count > 0)
 										{
-											int j5 ;
-											for ( j5=0; j5 <= ( objItem.DropDownItems.Count - 1 ); j5 ++ )
+											int j ;
+											for ( j=0; j <= ( objItem.DropDownItems.Count - 1 ); j ++ )
 											{
-												strDictionaryField = (WinControlContainer + "." + i5.ToString() + "." + j5.ToString()).ToUpper();
+												strDictionaryField = (WinControlContainer + "." + i.ToString() + "." + j.ToString()).ToUpper();
 												if (m_Dict.ContainsKey(strDictionaryField))
 												{
                                                     mytext = m_Dict[strDictionaryField];
-													objItem.DropDownItems[j5].Text = mytext;
+													objItem.DropDownItems[j].Text = mytext;
 												}
 
-											}	//For j5...
+											}	//For j...
 										}
 									}
 									catch (Exception ex)
@@ -453,7 +452,7 @@ namespace clsLanguages
 											// Keys are stored upper case to match ScanControls,
 											// which always upper-cases its lookup path before
 											// searching.
-											Key = Strings.UCase(Strings.Left(strTrimmed, tpos - 1)).ToUpper();
+											Key = Strings.UCase(Strings.Left(strTrimmed, tpos - 1));
 											Value = string.Empty;
 											// A line ending in "=" keeps an empty value, which
 											// later blanks the control text.
