@@ -47,8 +47,8 @@ Partial Public Class frmMain
         Me.lblDevInfo_Traffic_TxByte.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Traffic_TxByte.Location = New System.Drawing.Point(210, 79)
         Me.lblDevInfo_Traffic_TxByte.Name = "lblDevInfo_Traffic_TxByte"
-        Me.lblDevInfo_Traffic_TxByte.Size = New System.Drawing.Size(MICRO_CODE_SYNERGY, 13)
-        Me.lblDevInfo_Traffic_TxByte.TabIndex = FW_CODE_REWIND1_STD
+        Me.lblDevInfo_Traffic_TxByte.Size = New System.Drawing.Size(27, 13)
+        Me.lblDevInfo_Traffic_TxByte.TabIndex = 200
         Me.lblDevInfo_Traffic_TxByte.Text = "byte"
         '
         'lblDevInfo_Traffic_RxByte
@@ -58,7 +58,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_Traffic_RxByte.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Traffic_RxByte.Location = New System.Drawing.Point(211, 51)
         Me.lblDevInfo_Traffic_RxByte.Name = "lblDevInfo_Traffic_RxByte"
-        Me.lblDevInfo_Traffic_RxByte.Size = New System.Drawing.Size(MICRO_CODE_SYNERGY, 13)
+        Me.lblDevInfo_Traffic_RxByte.Size = New System.Drawing.Size(27, 13)
         Me.lblDevInfo_Traffic_RxByte.TabIndex = 199
         Me.lblDevInfo_Traffic_RxByte.Text = "byte"
         '
@@ -69,7 +69,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_Traffic_TotByte.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Traffic_TotByte.Location = New System.Drawing.Point(211, 24)
         Me.lblDevInfo_Traffic_TotByte.Name = "lblDevInfo_Traffic_TotByte"
-        Me.lblDevInfo_Traffic_TotByte.Size = New System.Drawing.Size(MICRO_CODE_SYNERGY, 13)
+        Me.lblDevInfo_Traffic_TotByte.Size = New System.Drawing.Size(27, 13)
         Me.lblDevInfo_Traffic_TotByte.TabIndex = 198
         Me.lblDevInfo_Traffic_TotByte.Text = "byte"
         '
@@ -79,7 +79,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_Traffic_Tot.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Traffic_Tot.Location = New System.Drawing.Point(7, 24)
         Me.lblDevInfo_Traffic_Tot.Name = "lblDevInfo_Traffic_Tot"
-        Me.lblDevInfo_Traffic_Tot.Size = New System.Drawing.Size(MICRO_CODE_RZ, 13)
+        Me.lblDevInfo_Traffic_Tot.Size = New System.Drawing.Size(26, 13)
         Me.lblDevInfo_Traffic_Tot.TabIndex = 197
         Me.lblDevInfo_Traffic_Tot.Text = "Tot"
         '
@@ -90,7 +90,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Traffic_Tot.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Traffic_Tot.Location = New System.Drawing.Point(53, 19)
         Me.txtDevInfo_Traffic_Tot.Name = "txtDevInfo_Traffic_Tot"
-        Me.txtDevInfo_Traffic_Tot.Size = New System.Drawing.Size(152, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Traffic_Tot.Size = New System.Drawing.Size(152, 20)
         Me.txtDevInfo_Traffic_Tot.TabIndex = 196
         Me.txtDevInfo_Traffic_Tot.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -111,7 +111,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Traffic_Tx.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Traffic_Tx.Location = New System.Drawing.Point(53, 74)
         Me.txtDevInfo_Traffic_Tx.Name = "txtDevInfo_Traffic_Tx"
-        Me.txtDevInfo_Traffic_Tx.Size = New System.Drawing.Size(152, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Traffic_Tx.Size = New System.Drawing.Size(152, 20)
         Me.txtDevInfo_Traffic_Tx.TabIndex = 194
         Me.txtDevInfo_Traffic_Tx.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -132,7 +132,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Traffic_Rx.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Traffic_Rx.Location = New System.Drawing.Point(53, 46)
         Me.txtDevInfo_Traffic_Rx.Name = "txtDevInfo_Traffic_Rx"
-        Me.txtDevInfo_Traffic_Rx.Size = New System.Drawing.Size(152, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Traffic_Rx.Size = New System.Drawing.Size(152, 20)
         Me.txtDevInfo_Traffic_Rx.TabIndex = 192
         Me.txtDevInfo_Traffic_Rx.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -149,7 +149,7 @@ Partial Public Class frmMain
         Me.GBox_SIM_Info.Location = New System.Drawing.Point(7, 143)
         Me.GBox_SIM_Info.Name = "GBox_SIM_Info"
         Me.GBox_SIM_Info.Size = New System.Drawing.Size(246, 101)
-        Me.GBox_SIM_Info.TabIndex = FW_CODE_REWIND1_STD
+        Me.GBox_SIM_Info.TabIndex = 200
         Me.GBox_SIM_Info.TabStop = False
         Me.GBox_SIM_Info.Text = "SIM"
         '
@@ -170,7 +170,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_SIM_Status.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_SIM_Status.Location = New System.Drawing.Point(53, 19)
         Me.txtDevInfo_SIM_Status.Name = "txtDevInfo_SIM_Status"
-        Me.txtDevInfo_SIM_Status.Size = New System.Drawing.Size(187, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_SIM_Status.Size = New System.Drawing.Size(187, 20)
         Me.txtDevInfo_SIM_Status.TabIndex = 196
         Me.txtDevInfo_SIM_Status.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -191,7 +191,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_SIM_IMSI.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_SIM_IMSI.Location = New System.Drawing.Point(53, 72)
         Me.txtDevInfo_SIM_IMSI.Name = "txtDevInfo_SIM_IMSI"
-        Me.txtDevInfo_SIM_IMSI.Size = New System.Drawing.Size(187, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_SIM_IMSI.Size = New System.Drawing.Size(187, 20)
         Me.txtDevInfo_SIM_IMSI.TabIndex = 194
         Me.txtDevInfo_SIM_IMSI.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -201,7 +201,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_SIM_ICCID.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_SIM_ICCID.Location = New System.Drawing.Point(6, 49)
         Me.lblDevInfo_SIM_ICCID.Name = "lblDevInfo_SIM_ICCID"
-        Me.lblDevInfo_SIM_ICCID.Size = New System.Drawing.Size(SERIAL_TIMEOUT, 13)
+        Me.lblDevInfo_SIM_ICCID.Size = New System.Drawing.Size(40, 13)
         Me.lblDevInfo_SIM_ICCID.TabIndex = 193
         Me.lblDevInfo_SIM_ICCID.Text = "ICCID"
         '
@@ -212,7 +212,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_SIM_ICCID.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_SIM_ICCID.Location = New System.Drawing.Point(53, 45)
         Me.txtDevInfo_SIM_ICCID.Name = "txtDevInfo_SIM_ICCID"
-        Me.txtDevInfo_SIM_ICCID.Size = New System.Drawing.Size(187, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_SIM_ICCID.Size = New System.Drawing.Size(187, 20)
         Me.txtDevInfo_SIM_ICCID.TabIndex = 192
         Me.txtDevInfo_SIM_ICCID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -237,7 +237,7 @@ Partial Public Class frmMain
         '
         Me.Label14.AutoSize = True
         Me.Label14.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label14.Location = New System.Drawing.Point(5, MICRO_CODE_RX)
+        Me.Label14.Location = New System.Drawing.Point(5, 25)
         Me.Label14.Name = "Label14"
         Me.Label14.Size = New System.Drawing.Size(53, 13)
         Me.Label14.TabIndex = 195
@@ -250,7 +250,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Modem_FW.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Modem_FW.Location = New System.Drawing.Point(63, 21)
         Me.txtDevInfo_Modem_FW.Name = "txtDevInfo_Modem_FW"
-        Me.txtDevInfo_Modem_FW.Size = New System.Drawing.Size(176, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Modem_FW.Size = New System.Drawing.Size(176, 20)
         Me.txtDevInfo_Modem_FW.TabIndex = 194
         Me.txtDevInfo_Modem_FW.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -271,7 +271,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Modem_IP.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Modem_IP.Location = New System.Drawing.Point(58, 74)
         Me.txtDevInfo_Modem_IP.Name = "txtDevInfo_Modem_IP"
-        Me.txtDevInfo_Modem_IP.Size = New System.Drawing.Size(184, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Modem_IP.Size = New System.Drawing.Size(184, 20)
         Me.txtDevInfo_Modem_IP.TabIndex = 192
         Me.txtDevInfo_Modem_IP.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -292,7 +292,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Modem_IMEI.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Modem_IMEI.Location = New System.Drawing.Point(57, 47)
         Me.txtDevInfo_Modem_IMEI.Name = "txtDevInfo_Modem_IMEI"
-        Me.txtDevInfo_Modem_IMEI.Size = New System.Drawing.Size(184, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Modem_IMEI.Size = New System.Drawing.Size(184, 20)
         Me.txtDevInfo_Modem_IMEI.TabIndex = 190
         Me.txtDevInfo_Modem_IMEI.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -326,7 +326,7 @@ Partial Public Class frmMain
         '
         Me.lblDevInfo_Tank_Status.AutoSize = True
         Me.lblDevInfo_Tank_Status.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblDevInfo_Tank_Status.Location = New System.Drawing.Point(FIELD_LANG_SPA, 45)
+        Me.lblDevInfo_Tank_Status.Location = New System.Drawing.Point(11, 45)
         Me.lblDevInfo_Tank_Status.Name = "lblDevInfo_Tank_Status"
         Me.lblDevInfo_Tank_Status.Size = New System.Drawing.Size(43, 13)
         Me.lblDevInfo_Tank_Status.TabIndex = 198
@@ -357,7 +357,7 @@ Partial Public Class frmMain
         Me.Panel7.Controls.Add(Me.txtDevInfo_Tank_ConvPts)
         Me.Panel7.Location = New System.Drawing.Point(8, 175)
         Me.Panel7.Name = "Panel7"
-        Me.Panel7.Size = New System.Drawing.Size(FW_CODE_ATS115, 105)
+        Me.Panel7.Size = New System.Drawing.Size(244, 105)
         Me.Panel7.TabIndex = 190
         '
         'lblDevInfo_DebugAIPercUM
@@ -387,7 +387,7 @@ Partial Public Class frmMain
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_Tank_AIPerc.Location = New System.Drawing.Point(83, 72)
         Me.txtDevInfo_Tank_AIPerc.Name = "txtDevInfo_Tank_AIPerc"
-        Me.txtDevInfo_Tank_AIPerc.Size = New System.Drawing.Size(129, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Tank_AIPerc.Size = New System.Drawing.Size(129, 20)
         Me.txtDevInfo_Tank_AIPerc.TabIndex = 203
         Me.txtDevInfo_Tank_AIPerc.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -398,7 +398,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_DebugAImVUM.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_DebugAImVUM.Location = New System.Drawing.Point(215, 56)
         Me.lblDevInfo_DebugAImVUM.Name = "lblDevInfo_DebugAImVUM"
-        Me.lblDevInfo_DebugAImVUM.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, 13)
+        Me.lblDevInfo_DebugAImVUM.Size = New System.Drawing.Size(14, 13)
         Me.lblDevInfo_DebugAImVUM.TabIndex = 202
         Me.lblDevInfo_DebugAImVUM.Text = "V"
         '
@@ -418,8 +418,8 @@ Partial Public Class frmMain
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_Tank_AImV.Location = New System.Drawing.Point(83, 51)
         Me.txtDevInfo_Tank_AImV.Name = "txtDevInfo_Tank_AImV"
-        Me.txtDevInfo_Tank_AImV.Size = New System.Drawing.Size(129, MB_IREG_REW_MODEM_FW_NREGS)
-        Me.txtDevInfo_Tank_AImV.TabIndex = FW_CODE_REWIND1_STD
+        Me.txtDevInfo_Tank_AImV.Size = New System.Drawing.Size(129, 20)
+        Me.txtDevInfo_Tank_AImV.TabIndex = 200
         Me.txtDevInfo_Tank_AImV.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'lblDevInfo_DebugTankInfo
@@ -459,7 +459,7 @@ Partial Public Class frmMain
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_Tank_ConvPts.Location = New System.Drawing.Point(83, 29)
         Me.txtDevInfo_Tank_ConvPts.Name = "txtDevInfo_Tank_ConvPts"
-        Me.txtDevInfo_Tank_ConvPts.Size = New System.Drawing.Size(129, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Tank_ConvPts.Size = New System.Drawing.Size(129, 20)
         Me.txtDevInfo_Tank_ConvPts.TabIndex = 196
         Me.txtDevInfo_Tank_ConvPts.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -500,7 +500,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_Reserve_UM_Lit.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Reserve_UM_Lit.Location = New System.Drawing.Point(229, 77)
         Me.lblDevInfo_Reserve_UM_Lit.Name = "lblDevInfo_Reserve_UM_Lit"
-        Me.lblDevInfo_Reserve_UM_Lit.Size = New System.Drawing.Size(FIELD_LANG_POR, 13)
+        Me.lblDevInfo_Reserve_UM_Lit.Size = New System.Drawing.Size(10, 13)
         Me.lblDevInfo_Reserve_UM_Lit.TabIndex = 198
         Me.lblDevInfo_Reserve_UM_Lit.Text = "l"
         '
@@ -511,7 +511,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_Level_UM_Lit.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Level_UM_Lit.Location = New System.Drawing.Point(229, 8)
         Me.lblDevInfo_Level_UM_Lit.Name = "lblDevInfo_Level_UM_Lit"
-        Me.lblDevInfo_Level_UM_Lit.Size = New System.Drawing.Size(FIELD_LANG_POR, 13)
+        Me.lblDevInfo_Level_UM_Lit.Size = New System.Drawing.Size(10, 13)
         Me.lblDevInfo_Level_UM_Lit.TabIndex = 195
         Me.lblDevInfo_Level_UM_Lit.Text = "l"
         '
@@ -522,7 +522,7 @@ Partial Public Class frmMain
         Me.lblDevInfo_Capacity_UM_Lit.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblDevInfo_Capacity_UM_Lit.Location = New System.Drawing.Point(229, 55)
         Me.lblDevInfo_Capacity_UM_Lit.Name = "lblDevInfo_Capacity_UM_Lit"
-        Me.lblDevInfo_Capacity_UM_Lit.Size = New System.Drawing.Size(FIELD_LANG_POR, 13)
+        Me.lblDevInfo_Capacity_UM_Lit.Size = New System.Drawing.Size(10, 13)
         Me.lblDevInfo_Capacity_UM_Lit.TabIndex = 197
         Me.lblDevInfo_Capacity_UM_Lit.Text = "l"
         '
@@ -542,9 +542,9 @@ Partial Public Class frmMain
         Me.txtDevInfo_Tank_LevPerc.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_Tank_LevPerc.BackColor = System.Drawing.Color.LemonChiffon
-        Me.txtDevInfo_Tank_LevPerc.Location = New System.Drawing.Point(68, MICRO_CODE_RZ)
+        Me.txtDevInfo_Tank_LevPerc.Location = New System.Drawing.Point(68, 26)
         Me.txtDevInfo_Tank_LevPerc.Name = "txtDevInfo_Tank_LevPerc"
-        Me.txtDevInfo_Tank_LevPerc.Size = New System.Drawing.Size(157, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Tank_LevPerc.Size = New System.Drawing.Size(157, 20)
         Me.txtDevInfo_Tank_LevPerc.TabIndex = 194
         Me.txtDevInfo_Tank_LevPerc.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -607,7 +607,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_Tank_LevLit.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_Tank_LevLit.Location = New System.Drawing.Point(68, 3)
         Me.txtDevInfo_Tank_LevLit.Name = "txtDevInfo_Tank_LevLit"
-        Me.txtDevInfo_Tank_LevLit.Size = New System.Drawing.Size(157, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_Tank_LevLit.Size = New System.Drawing.Size(157, 20)
         Me.txtDevInfo_Tank_LevLit.TabIndex = 0
         Me.txtDevInfo_Tank_LevLit.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -645,7 +645,7 @@ Partial Public Class frmMain
         '
         Me.txtDevInfo_CmdBoardToSend.Location = New System.Drawing.Point(67, 43)
         Me.txtDevInfo_CmdBoardToSend.Name = "txtDevInfo_CmdBoardToSend"
-        Me.txtDevInfo_CmdBoardToSend.Size = New System.Drawing.Size(83, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_CmdBoardToSend.Size = New System.Drawing.Size(83, 20)
         Me.txtDevInfo_CmdBoardToSend.TabIndex = 1
         Me.txtDevInfo_CmdBoardToSend.Text = "1"
         '
@@ -653,7 +653,7 @@ Partial Public Class frmMain
         '
         Me.lblDevInfo_SendBoardCmdDes.AutoSize = True
         Me.lblDevInfo_SendBoardCmdDes.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblDevInfo_SendBoardCmdDes.Location = New System.Drawing.Point(3, FIELD_LANG_SPA)
+        Me.lblDevInfo_SendBoardCmdDes.Location = New System.Drawing.Point(3, 11)
         Me.lblDevInfo_SendBoardCmdDes.Name = "lblDevInfo_SendBoardCmdDes"
         Me.lblDevInfo_SendBoardCmdDes.Size = New System.Drawing.Size(198, 13)
         Me.lblDevInfo_SendBoardCmdDes.TabIndex = 0
@@ -693,7 +693,7 @@ Partial Public Class frmMain
         Me.Panel9.Controls.Add(Me.txtDevInfo_GPS_Status)
         Me.Panel9.Location = New System.Drawing.Point(4, 46)
         Me.Panel9.Name = "Panel9"
-        Me.Panel9.Size = New System.Drawing.Size(MB_IREG_REW_VBATT_START_REG, 333)
+        Me.Panel9.Size = New System.Drawing.Size(252, 333)
         Me.Panel9.TabIndex = 199
         '
         'lblDevInfo_GPS_FW_Rev
@@ -735,7 +735,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_UTC_Time.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_UTC_Time.Location = New System.Drawing.Point(108, 206)
         Me.txtDevInfo_GPS_UTC_Time.Name = "txtDevInfo_GPS_UTC_Time"
-        Me.txtDevInfo_GPS_UTC_Time.Size = New System.Drawing.Size(140, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_UTC_Time.Size = New System.Drawing.Size(140, 20)
         Me.txtDevInfo_GPS_UTC_Time.TabIndex = 206
         Me.txtDevInfo_GPS_UTC_Time.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -756,7 +756,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_UTC_Date.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_UTC_Date.Location = New System.Drawing.Point(108, 180)
         Me.txtDevInfo_GPS_UTC_Date.Name = "txtDevInfo_GPS_UTC_Date"
-        Me.txtDevInfo_GPS_UTC_Date.Size = New System.Drawing.Size(140, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_UTC_Date.Size = New System.Drawing.Size(140, 20)
         Me.txtDevInfo_GPS_UTC_Date.TabIndex = 204
         Me.txtDevInfo_GPS_UTC_Date.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -777,7 +777,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_HDOP.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_HDOP.Location = New System.Drawing.Point(159, 153)
         Me.txtDevInfo_GPS_HDOP.Name = "txtDevInfo_GPS_HDOP"
-        Me.txtDevInfo_GPS_HDOP.Size = New System.Drawing.Size(89, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_HDOP.Size = New System.Drawing.Size(89, 20)
         Me.txtDevInfo_GPS_HDOP.TabIndex = 202
         Me.txtDevInfo_GPS_HDOP.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -798,8 +798,8 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_Altitude.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_Altitude.Location = New System.Drawing.Point(159, 126)
         Me.txtDevInfo_GPS_Altitude.Name = "txtDevInfo_GPS_Altitude"
-        Me.txtDevInfo_GPS_Altitude.Size = New System.Drawing.Size(89, MB_IREG_REW_MODEM_FW_NREGS)
-        Me.txtDevInfo_GPS_Altitude.TabIndex = FW_CODE_REWIND1_STD
+        Me.txtDevInfo_GPS_Altitude.Size = New System.Drawing.Size(89, 20)
+        Me.txtDevInfo_GPS_Altitude.TabIndex = 200
         Me.txtDevInfo_GPS_Altitude.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'lblDevInfo_GPS_NumSat
@@ -819,7 +819,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_NumSat.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_NumSat.Location = New System.Drawing.Point(159, 99)
         Me.txtDevInfo_GPS_NumSat.Name = "txtDevInfo_GPS_NumSat"
-        Me.txtDevInfo_GPS_NumSat.Size = New System.Drawing.Size(89, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_NumSat.Size = New System.Drawing.Size(89, 20)
         Me.txtDevInfo_GPS_NumSat.TabIndex = 198
         Me.txtDevInfo_GPS_NumSat.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -840,7 +840,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_Latitude.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_Latitude.Location = New System.Drawing.Point(73, 43)
         Me.txtDevInfo_GPS_Latitude.Name = "txtDevInfo_GPS_Latitude"
-        Me.txtDevInfo_GPS_Latitude.Size = New System.Drawing.Size(174, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_Latitude.Size = New System.Drawing.Size(174, 20)
         Me.txtDevInfo_GPS_Latitude.TabIndex = 196
         Me.txtDevInfo_GPS_Latitude.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -861,7 +861,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_Longitude.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_Longitude.Location = New System.Drawing.Point(73, 72)
         Me.txtDevInfo_GPS_Longitude.Name = "txtDevInfo_GPS_Longitude"
-        Me.txtDevInfo_GPS_Longitude.Size = New System.Drawing.Size(175, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_Longitude.Size = New System.Drawing.Size(175, 20)
         Me.txtDevInfo_GPS_Longitude.TabIndex = 194
         Me.txtDevInfo_GPS_Longitude.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -869,7 +869,7 @@ Partial Public Class frmMain
         '
         Me.lblDevInfo_GPS_Status.AutoSize = True
         Me.lblDevInfo_GPS_Status.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblDevInfo_GPS_Status.Location = New System.Drawing.Point(3, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.lblDevInfo_GPS_Status.Location = New System.Drawing.Point(3, 20)
         Me.lblDevInfo_GPS_Status.Name = "lblDevInfo_GPS_Status"
         Me.lblDevInfo_GPS_Status.Size = New System.Drawing.Size(43, 13)
         Me.lblDevInfo_GPS_Status.TabIndex = 193
@@ -882,7 +882,7 @@ Partial Public Class frmMain
         Me.txtDevInfo_GPS_Status.BackColor = System.Drawing.Color.LemonChiffon
         Me.txtDevInfo_GPS_Status.Location = New System.Drawing.Point(73, 16)
         Me.txtDevInfo_GPS_Status.Name = "txtDevInfo_GPS_Status"
-        Me.txtDevInfo_GPS_Status.Size = New System.Drawing.Size(174, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_GPS_Status.Size = New System.Drawing.Size(174, 20)
         Me.txtDevInfo_GPS_Status.TabIndex = 192
         Me.txtDevInfo_GPS_Status.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -920,15 +920,15 @@ Partial Public Class frmMain
         Me.Panel_DevInfo_AuxData3.Controls.Add(Me.txtDevInfo_AuxData3_Val)
         Me.Panel_DevInfo_AuxData3.Location = New System.Drawing.Point(6, 195)
         Me.Panel_DevInfo_AuxData3.Name = "Panel_DevInfo_AuxData3"
-        Me.Panel_DevInfo_AuxData3.Size = New System.Drawing.Size(FW_CODE_ATS115, 66)
-        Me.Panel_DevInfo_AuxData3.TabIndex = FW_CODE_REWIND1_STD
+        Me.Panel_DevInfo_AuxData3.Size = New System.Drawing.Size(244, 66)
+        Me.Panel_DevInfo_AuxData3.TabIndex = 200
         '
         'Pic_Led_Aux_Data_Valid_3
         '
         Me.Pic_Led_Aux_Data_Valid_3.BackColor = System.Drawing.Color.DarkGray
         Me.Pic_Led_Aux_Data_Valid_3.Location = New System.Drawing.Point(98, 48)
         Me.Pic_Led_Aux_Data_Valid_3.Name = "Pic_Led_Aux_Data_Valid_3"
-        Me.Pic_Led_Aux_Data_Valid_3.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_Aux_Data_Valid_3.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_Aux_Data_Valid_3.TabIndex = 205
         Me.Pic_Led_Aux_Data_Valid_3.TabStop = False
         '
@@ -956,7 +956,7 @@ Partial Public Class frmMain
         '
         Me.lblDevInfo_AuxData3_Val.AutoSize = True
         Me.lblDevInfo_AuxData3_Val.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblDevInfo_AuxData3_Val.Location = New System.Drawing.Point(13, MICRO_CODE_RZ)
+        Me.lblDevInfo_AuxData3_Val.Location = New System.Drawing.Point(13, 26)
         Me.lblDevInfo_AuxData3_Val.Name = "lblDevInfo_AuxData3_Val"
         Me.lblDevInfo_AuxData3_Val.Size = New System.Drawing.Size(75, 13)
         Me.lblDevInfo_AuxData3_Val.TabIndex = 197
@@ -968,7 +968,7 @@ Partial Public Class frmMain
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_AuxData3_Val.Location = New System.Drawing.Point(98, 23)
         Me.txtDevInfo_AuxData3_Val.Name = "txtDevInfo_AuxData3_Val"
-        Me.txtDevInfo_AuxData3_Val.Size = New System.Drawing.Size(136, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_AuxData3_Val.Size = New System.Drawing.Size(136, 20)
         Me.txtDevInfo_AuxData3_Val.TabIndex = 196
         Me.txtDevInfo_AuxData3_Val.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -983,7 +983,7 @@ Partial Public Class frmMain
         Me.Panel_DevInfo_AuxData2.Controls.Add(Me.txtDevInfo_AuxData2_Val)
         Me.Panel_DevInfo_AuxData2.Location = New System.Drawing.Point(6, 114)
         Me.Panel_DevInfo_AuxData2.Name = "Panel_DevInfo_AuxData2"
-        Me.Panel_DevInfo_AuxData2.Size = New System.Drawing.Size(FW_CODE_ATS115, 66)
+        Me.Panel_DevInfo_AuxData2.Size = New System.Drawing.Size(244, 66)
         Me.Panel_DevInfo_AuxData2.TabIndex = 199
         '
         'Pic_Led_Aux_Data_Valid_2

@@ -10,7 +10,7 @@ Partial Class frmMain
         '
         'Pic_Led_Aux_Data_Valid_2
         '
-        Me.Pic_Led_Aux_Data_Valid_2.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_Aux_Data_Valid_2.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_Aux_Data_Valid_2.TabIndex = 205
         Me.Pic_Led_Aux_Data_Valid_2.TabStop = False
         '
@@ -38,7 +38,7 @@ Partial Class frmMain
         '
         Me.lblDevInfo_AuxData2_Val.AutoSize = True
         Me.lblDevInfo_AuxData2_Val.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblDevInfo_AuxData2_Val.Location = New System.Drawing.Point(13, MICRO_CODE_SYNERGY)
+        Me.lblDevInfo_AuxData2_Val.Location = New System.Drawing.Point(13, 27)
         Me.lblDevInfo_AuxData2_Val.Name = "lblDevInfo_AuxData2_Val"
         Me.lblDevInfo_AuxData2_Val.Size = New System.Drawing.Size(75, 13)
         Me.lblDevInfo_AuxData2_Val.TabIndex = 197
@@ -50,7 +50,7 @@ Partial Class frmMain
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_AuxData2_Val.Location = New System.Drawing.Point(98, 23)
         Me.txtDevInfo_AuxData2_Val.Name = "txtDevInfo_AuxData2_Val"
-        Me.txtDevInfo_AuxData2_Val.Size = New System.Drawing.Size(136, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_AuxData2_Val.Size = New System.Drawing.Size(136, 20)
         Me.txtDevInfo_AuxData2_Val.TabIndex = 196
         Me.txtDevInfo_AuxData2_Val.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -74,7 +74,7 @@ Partial Class frmMain
         Me.Panel_DevInfo_AuxData1.Controls.Add(Me.txtDevInfo_AuxData1_Val)
         Me.Panel_DevInfo_AuxData1.Location = New System.Drawing.Point(6, 34)
         Me.Panel_DevInfo_AuxData1.Name = "Panel_DevInfo_AuxData1"
-        Me.Panel_DevInfo_AuxData1.Size = New System.Drawing.Size(FW_CODE_ATS115, 66)
+        Me.Panel_DevInfo_AuxData1.Size = New System.Drawing.Size(244, 66)
         Me.Panel_DevInfo_AuxData1.TabIndex = 191
         '
         'Pic_Led_Aux_Data_Valid_1
@@ -82,7 +82,7 @@ Partial Class frmMain
         Me.Pic_Led_Aux_Data_Valid_1.BackColor = System.Drawing.Color.DarkGray
         Me.Pic_Led_Aux_Data_Valid_1.Location = New System.Drawing.Point(98, 47)
         Me.Pic_Led_Aux_Data_Valid_1.Name = "Pic_Led_Aux_Data_Valid_1"
-        Me.Pic_Led_Aux_Data_Valid_1.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_Aux_Data_Valid_1.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_Aux_Data_Valid_1.TabIndex = 203
         Me.Pic_Led_Aux_Data_Valid_1.TabStop = False
         '
@@ -93,7 +93,7 @@ Partial Class frmMain
         Me.lblDevInfo_AuxData1_Valid.Location = New System.Drawing.Point(22, 46)
         Me.lblDevInfo_AuxData1_Valid.Name = "lblDevInfo_AuxData1_Valid"
         Me.lblDevInfo_AuxData1_Valid.Size = New System.Drawing.Size(70, 13)
-        Me.lblDevInfo_AuxData1_Valid.TabIndex = FW_CODE_REWIND1_STD
+        Me.lblDevInfo_AuxData1_Valid.TabIndex = 200
         Me.lblDevInfo_AuxData1_Valid.Text = "Valid / Valido"
         '
         'lblDevInfo_AuxData1
@@ -110,7 +110,7 @@ Partial Class frmMain
         '
         Me.lblDevInfo_AuxData1_Val.AutoSize = True
         Me.lblDevInfo_AuxData1_Val.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblDevInfo_AuxData1_Val.Location = New System.Drawing.Point(13, MICRO_CODE_RZ)
+        Me.lblDevInfo_AuxData1_Val.Location = New System.Drawing.Point(13, 26)
         Me.lblDevInfo_AuxData1_Val.Name = "lblDevInfo_AuxData1_Val"
         Me.lblDevInfo_AuxData1_Val.Size = New System.Drawing.Size(75, 13)
         Me.lblDevInfo_AuxData1_Val.TabIndex = 197
@@ -122,7 +122,7 @@ Partial Class frmMain
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDevInfo_AuxData1_Val.Location = New System.Drawing.Point(98, 23)
         Me.txtDevInfo_AuxData1_Val.Name = "txtDevInfo_AuxData1_Val"
-        Me.txtDevInfo_AuxData1_Val.Size = New System.Drawing.Size(136, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtDevInfo_AuxData1_Val.Size = New System.Drawing.Size(136, 20)
         Me.txtDevInfo_AuxData1_Val.TabIndex = 196
         Me.txtDevInfo_AuxData1_Val.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -147,7 +147,7 @@ Partial Class frmMain
         Me.Panel_Rewind_DevInfo.Controls.Add(Me.lblDevInfo_GSM_Level)
         Me.Panel_Rewind_DevInfo.Location = New System.Drawing.Point(6, 257)
         Me.Panel_Rewind_DevInfo.Name = "Panel_Rewind_DevInfo"
-        Me.Panel_Rewind_DevInfo.Size = New System.Drawing.Size(FW_CODE_GC315, 232)
+        Me.Panel_Rewind_DevInfo.Size = New System.Drawing.Size(231, 232)
         Me.Panel_Rewind_DevInfo.TabIndex = 188
         Me.Panel_Rewind_DevInfo.Visible = False
         '
@@ -329,7 +329,7 @@ Partial Class frmMain
         Me.Panel2.Controls.Add(Me.lblIdCode)
         Me.Panel2.Location = New System.Drawing.Point(6, 79)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(FW_CODE_GC315, 174)
+        Me.Panel2.Size = New System.Drawing.Size(231, 174)
         Me.Panel2.TabIndex = 186
         '
         'txtBoardCode
@@ -381,7 +381,7 @@ Partial Class frmMain
         Me.Panel4.Controls.Add(Me.lblRxCounters)
         Me.Panel4.Location = New System.Drawing.Point(6, 6)
         Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(FW_CODE_GC315, 67)
+        Me.Panel4.Size = New System.Drawing.Size(231, 67)
         Me.Panel4.TabIndex = 187
         '
         'lblMessage
@@ -390,7 +390,7 @@ Partial Class frmMain
         Me.lblMessage.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblMessage.Location = New System.Drawing.Point(69, 29)
         Me.lblMessage.Name = "lblMessage"
-        Me.lblMessage.Size = New System.Drawing.Size(158, MICRO_CODE_RX)
+        Me.lblMessage.Size = New System.Drawing.Size(158, 25)
         Me.lblMessage.TabIndex = 178
         Me.lblMessage.Text = "Not Connected"
         Me.lblMessage.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -409,7 +409,7 @@ Partial Class frmMain
         Me.lblRxCounters.BackColor = System.Drawing.Color.FromArgb(CType(CType(207, Byte), Integer), CType(CType(237, Byte), Integer), CType(CType(214, Byte), Integer))
         Me.lblRxCounters.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblRxCounters.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblRxCounters.Location = New System.Drawing.Point(69, FIELD_LANG_POR)
+        Me.lblRxCounters.Location = New System.Drawing.Point(69, 10)
         Me.lblRxCounters.Name = "lblRxCounters"
         Me.lblRxCounters.Size = New System.Drawing.Size(77, 16)
         Me.lblRxCounters.TabIndex = 176
@@ -463,36 +463,36 @@ Partial Class frmMain
         'Pic_Led_WP_Transfer
         '
         Me.Pic_Led_WP_Transfer.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_WP_Transfer.Location = New System.Drawing.Point(FW_CODE_ATS115, 335)
+        Me.Pic_Led_WP_Transfer.Location = New System.Drawing.Point(244, 335)
         Me.Pic_Led_WP_Transfer.Name = "Pic_Led_WP_Transfer"
-        Me.Pic_Led_WP_Transfer.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_WP_Transfer.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_WP_Transfer.TabIndex = 209
         Me.Pic_Led_WP_Transfer.TabStop = False
         '
         'Pic_Led_WP_Send
         '
         Me.Pic_Led_WP_Send.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_WP_Send.Location = New System.Drawing.Point(FW_CODE_ATS115, 307)
+        Me.Pic_Led_WP_Send.Location = New System.Drawing.Point(244, 307)
         Me.Pic_Led_WP_Send.Name = "Pic_Led_WP_Send"
-        Me.Pic_Led_WP_Send.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_WP_Send.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_WP_Send.TabIndex = 208
         Me.Pic_Led_WP_Send.TabStop = False
         '
         'Pic_Led_WP_Erase
         '
         Me.Pic_Led_WP_Erase.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_WP_Erase.Location = New System.Drawing.Point(FW_CODE_ATS115, 272)
+        Me.Pic_Led_WP_Erase.Location = New System.Drawing.Point(244, 272)
         Me.Pic_Led_WP_Erase.Name = "Pic_Led_WP_Erase"
-        Me.Pic_Led_WP_Erase.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_WP_Erase.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_WP_Erase.TabIndex = 207
         Me.Pic_Led_WP_Erase.TabStop = False
         '
         'Pic_Led_WP_Connect
         '
         Me.Pic_Led_WP_Connect.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_WP_Connect.Location = New System.Drawing.Point(FW_CODE_ATS115, FW_CODE_REWIND2)
+        Me.Pic_Led_WP_Connect.Location = New System.Drawing.Point(244, 241)
         Me.Pic_Led_WP_Connect.Name = "Pic_Led_WP_Connect"
-        Me.Pic_Led_WP_Connect.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_WP_Connect.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_WP_Connect.TabIndex = 206
         Me.Pic_Led_WP_Connect.TabStop = False
         '
@@ -501,7 +501,7 @@ Partial Class frmMain
         Me.Pic_Led_WP_ReadFiles.BackColor = System.Drawing.Color.DarkGray
         Me.Pic_Led_WP_ReadFiles.Location = New System.Drawing.Point(186, 80)
         Me.Pic_Led_WP_ReadFiles.Name = "Pic_Led_WP_ReadFiles"
-        Me.Pic_Led_WP_ReadFiles.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_WP_ReadFiles.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_WP_ReadFiles.TabIndex = 205
         Me.Pic_Led_WP_ReadFiles.TabStop = False
         '
@@ -575,7 +575,7 @@ Partial Class frmMain
         '
         Me.lbl_FlashRead_Addr.AutoSize = True
         Me.lbl_FlashRead_Addr.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lbl_FlashRead_Addr.Location = New System.Drawing.Point(4, MICRO_CODE_RX)
+        Me.lbl_FlashRead_Addr.Location = New System.Drawing.Point(4, 25)
         Me.lbl_FlashRead_Addr.Name = "lbl_FlashRead_Addr"
         Me.lbl_FlashRead_Addr.Size = New System.Drawing.Size(45, 13)
         Me.lbl_FlashRead_Addr.TabIndex = 203
@@ -586,7 +586,7 @@ Partial Class frmMain
         Me.txt_FlashRead_Addr.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txt_FlashRead_Addr.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txt_FlashRead_Addr.Location = New System.Drawing.Point(55, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txt_FlashRead_Addr.Location = New System.Drawing.Point(55, 20)
         Me.txt_FlashRead_Addr.Name = "txt_FlashRead_Addr"
         Me.txt_FlashRead_Addr.Size = New System.Drawing.Size(97, 22)
         Me.txt_FlashRead_Addr.TabIndex = 202
@@ -595,10 +595,10 @@ Partial Class frmMain
         '
         'bt_ReadWebPagesFromFlashSPI
         '
-        Me.bt_ReadWebPagesFromFlashSPI.Location = New System.Drawing.Point(159, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.bt_ReadWebPagesFromFlashSPI.Location = New System.Drawing.Point(159, 20)
         Me.bt_ReadWebPagesFromFlashSPI.Name = "bt_ReadWebPagesFromFlashSPI"
         Me.bt_ReadWebPagesFromFlashSPI.Size = New System.Drawing.Size(132, 47)
-        Me.bt_ReadWebPagesFromFlashSPI.TabIndex = FW_CODE_REWIND1_STD
+        Me.bt_ReadWebPagesFromFlashSPI.TabIndex = 200
         Me.bt_ReadWebPagesFromFlashSPI.Text = "Leggi pagina web da Flash SPI"
         Me.bt_ReadWebPagesFromFlashSPI.UseVisualStyleBackColor = True
         '
@@ -626,7 +626,7 @@ Partial Class frmMain
         '
         Me.lbl_WP_Connect.AutoSize = True
         Me.lbl_WP_Connect.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lbl_WP_Connect.Location = New System.Drawing.Point(165, FW_CODE_REWIND2)
+        Me.lbl_WP_Connect.Location = New System.Drawing.Point(165, 241)
         Me.lbl_WP_Connect.Name = "lbl_WP_Connect"
         Me.lbl_WP_Connect.Size = New System.Drawing.Size(64, 16)
         Me.lbl_WP_Connect.TabIndex = 197
@@ -645,7 +645,7 @@ Partial Class frmMain
         Me.bt_SendWebPages.BackColor = System.Drawing.Color.LightGray
         Me.bt_SendWebPages.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
         Me.bt_SendWebPages.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.bt_SendWebPages.Location = New System.Drawing.Point(9, FW_CODE_REWIND1_ULT)
+        Me.bt_SendWebPages.Location = New System.Drawing.Point(9, 235)
         Me.bt_SendWebPages.Name = "bt_SendWebPages"
         Me.bt_SendWebPages.Size = New System.Drawing.Size(106, 47)
         Me.bt_SendWebPages.TabIndex = 194
@@ -656,7 +656,7 @@ Partial Class frmMain
         '
         Me.btTryWeb1.Location = New System.Drawing.Point(392, 403)
         Me.btTryWeb1.Name = "btTryWeb1"
-        Me.btTryWeb1.Size = New System.Drawing.Size(95, MICRO_CODE_RX)
+        Me.btTryWeb1.Size = New System.Drawing.Size(95, 25)
         Me.btTryWeb1.TabIndex = 193
         Me.btTryWeb1.Text = "Prova Split"
         Me.btTryWeb1.UseVisualStyleBackColor = True
@@ -686,7 +686,7 @@ Partial Class frmMain
         'lbl_WebPage_Dir
         '
         Me.lbl_WebPage_Dir.AutoSize = True
-        Me.lbl_WebPage_Dir.Location = New System.Drawing.Point(6, FIELD_LANG_GRE)
+        Me.lbl_WebPage_Dir.Location = New System.Drawing.Point(6, 12)
         Me.lbl_WebPage_Dir.Name = "lbl_WebPage_Dir"
         Me.lbl_WebPage_Dir.Size = New System.Drawing.Size(48, 15)
         Me.lbl_WebPage_Dir.TabIndex = 190
@@ -696,7 +696,7 @@ Partial Class frmMain
         '
         Me.btWebPage_SelectDir.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btWebPage_SelectDir.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.btWebPage_SelectDir.Location = New System.Drawing.Point(477, WEB_MAX_FILES)
+        Me.btWebPage_SelectDir.Location = New System.Drawing.Point(477, 30)
         Me.btWebPage_SelectDir.Name = "btWebPage_SelectDir"
         Me.btWebPage_SelectDir.Size = New System.Drawing.Size(28, 23)
         Me.btWebPage_SelectDir.TabIndex = 189
@@ -708,9 +708,9 @@ Partial Class frmMain
         Me.txt_WebPage_Dir.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txt_WebPage_Dir.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txt_WebPage_Dir.Location = New System.Drawing.Point(6, WEB_MAX_FILES)
+        Me.txt_WebPage_Dir.Location = New System.Drawing.Point(6, 30)
         Me.txt_WebPage_Dir.Name = "txt_WebPage_Dir"
-        Me.txt_WebPage_Dir.Size = New System.Drawing.Size(467, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txt_WebPage_Dir.Size = New System.Drawing.Size(467, 20)
         Me.txt_WebPage_Dir.TabIndex = 188
         '
         'bt_ReadWebPages
@@ -749,7 +749,7 @@ Partial Class frmMain
         '
         'Panel10
         '
-        Me.Panel10.BackColor = System.Drawing.Color.FromArgb(CType(CType(168, Byte), Integer), FW_CODE_REWIND1_STD, CType(CType(210, Byte), Integer))
+        Me.Panel10.BackColor = System.Drawing.Color.FromArgb(CType(CType(168, Byte), Integer), CType(CType(200, Byte), Integer), CType(CType(210, Byte), Integer))
         Me.Panel10.Controls.Add(Me.Pic_Led_ReadID_Status)
         Me.Panel10.Controls.Add(Me.Label10)
         Me.Panel10.Controls.Add(Me.txt_ReadDevID_ID)
@@ -767,7 +767,7 @@ Partial Class frmMain
         Me.Pic_Led_ReadID_Status.BackColor = System.Drawing.Color.DarkGray
         Me.Pic_Led_ReadID_Status.Location = New System.Drawing.Point(77, 103)
         Me.Pic_Led_ReadID_Status.Name = "Pic_Led_ReadID_Status"
-        Me.Pic_Led_ReadID_Status.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_ReadID_Status.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_ReadID_Status.TabIndex = 204
         Me.Pic_Led_ReadID_Status.TabStop = False
         '
@@ -789,7 +789,7 @@ Partial Class frmMain
         Me.txt_ReadDevID_ID.Location = New System.Drawing.Point(113, 232)
         Me.txt_ReadDevID_ID.Name = "txt_ReadDevID_ID"
         Me.txt_ReadDevID_ID.ReadOnly = True
-        Me.txt_ReadDevID_ID.Size = New System.Drawing.Size(280, MICRO_CODE_RZ)
+        Me.txt_ReadDevID_ID.Size = New System.Drawing.Size(280, 26)
         Me.txt_ReadDevID_ID.TabIndex = 184
         Me.txt_ReadDevID_ID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -821,7 +821,7 @@ Partial Class frmMain
         Me.brReadDevID.BackColor = System.Drawing.Color.LightGray
         Me.brReadDevID.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.brReadDevID.ForeColor = System.Drawing.Color.Navy
-        Me.brReadDevID.Location = New System.Drawing.Point(MB_IREG_REW_MODEM_FW_NREGS, 16)
+        Me.brReadDevID.Location = New System.Drawing.Point(20, 16)
         Me.brReadDevID.Name = "brReadDevID"
         Me.brReadDevID.Size = New System.Drawing.Size(85, 44)
         Me.brReadDevID.TabIndex = 175
@@ -844,7 +844,7 @@ Partial Class frmMain
         Me.bt_ReadDevID.Enabled = False
         Me.bt_ReadDevID.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.bt_ReadDevID.ForeColor = System.Drawing.Color.Navy
-        Me.bt_ReadDevID.Location = New System.Drawing.Point(MB_IREG_REW_MODEM_FW_NREGS, MICRO_CODE_RZ)
+        Me.bt_ReadDevID.Location = New System.Drawing.Point(20, 26)
         Me.bt_ReadDevID.Name = "bt_ReadDevID"
         Me.bt_ReadDevID.Size = New System.Drawing.Size(85, 44)
         Me.bt_ReadDevID.TabIndex = 175

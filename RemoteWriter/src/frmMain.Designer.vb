@@ -440,7 +440,7 @@ Partial Class frmMain
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.Panel1.Controls.Add(Me.TC1)
-        Me.Panel1.Location = New System.Drawing.Point(4, MICRO_CODE_RX)
+        Me.Panel1.Location = New System.Drawing.Point(4, 25)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(518, 543)
         Me.Panel1.TabIndex = 0
@@ -524,63 +524,63 @@ Partial Class frmMain
         'Pic_Led_Reconnect
         '
         Me.Pic_Led_Reconnect.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_Reconnect.Location = New System.Drawing.Point(FIELD_LANG_GRE, 322)
+        Me.Pic_Led_Reconnect.Location = New System.Drawing.Point(12, 322)
         Me.Pic_Led_Reconnect.Name = "Pic_Led_Reconnect"
-        Me.Pic_Led_Reconnect.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_Reconnect.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_Reconnect.TabIndex = 207
         Me.Pic_Led_Reconnect.TabStop = False
         '
         'Pic_Led_MicroUpdate
         '
         Me.Pic_Led_MicroUpdate.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_MicroUpdate.Location = New System.Drawing.Point(FIELD_LANG_GRE, 282)
+        Me.Pic_Led_MicroUpdate.Location = New System.Drawing.Point(12, 282)
         Me.Pic_Led_MicroUpdate.Name = "Pic_Led_MicroUpdate"
-        Me.Pic_Led_MicroUpdate.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_MicroUpdate.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_MicroUpdate.TabIndex = 206
         Me.Pic_Led_MicroUpdate.TabStop = False
         '
         'Pic_Led_FirmwareWrite
         '
         Me.Pic_Led_FirmwareWrite.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_FirmwareWrite.Location = New System.Drawing.Point(FIELD_LANG_GRE, FW_CODE_ATS115)
+        Me.Pic_Led_FirmwareWrite.Location = New System.Drawing.Point(12, 244)
         Me.Pic_Led_FirmwareWrite.Name = "Pic_Led_FirmwareWrite"
-        Me.Pic_Led_FirmwareWrite.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_FirmwareWrite.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_FirmwareWrite.TabIndex = 203
         Me.Pic_Led_FirmwareWrite.TabStop = False
         '
         'Pic_Led_Transfer
         '
         Me.Pic_Led_Transfer.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_Transfer.Location = New System.Drawing.Point(FIELD_LANG_GRE, 184)
+        Me.Pic_Led_Transfer.Location = New System.Drawing.Point(12, 184)
         Me.Pic_Led_Transfer.Name = "Pic_Led_Transfer"
-        Me.Pic_Led_Transfer.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_Transfer.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_Transfer.TabIndex = 205
         Me.Pic_Led_Transfer.TabStop = False
         '
         'Pic_Led_EraseFlash
         '
         Me.Pic_Led_EraseFlash.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_EraseFlash.Location = New System.Drawing.Point(FIELD_LANG_GRE, 151)
+        Me.Pic_Led_EraseFlash.Location = New System.Drawing.Point(12, 151)
         Me.Pic_Led_EraseFlash.Name = "Pic_Led_EraseFlash"
-        Me.Pic_Led_EraseFlash.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_EraseFlash.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_EraseFlash.TabIndex = 204
         Me.Pic_Led_EraseFlash.TabStop = False
         '
         'Pic_Led_Connect
         '
         Me.Pic_Led_Connect.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_Connect.Location = New System.Drawing.Point(FIELD_LANG_GRE, 90)
+        Me.Pic_Led_Connect.Location = New System.Drawing.Point(12, 90)
         Me.Pic_Led_Connect.Name = "Pic_Led_Connect"
-        Me.Pic_Led_Connect.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_Connect.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_Connect.TabIndex = 203
         Me.Pic_Led_Connect.TabStop = False
         '
         'Pic_Led_ReadFile
         '
         Me.Pic_Led_ReadFile.BackColor = System.Drawing.Color.DarkGray
-        Me.Pic_Led_ReadFile.Location = New System.Drawing.Point(FIELD_LANG_GRE, 44)
+        Me.Pic_Led_ReadFile.Location = New System.Drawing.Point(12, 44)
         Me.Pic_Led_ReadFile.Name = "Pic_Led_ReadFile"
-        Me.Pic_Led_ReadFile.Size = New System.Drawing.Size(N_FIELDS_FILE_RW_BOARDS, N_FIELDS_FILE_RW_BOARDS)
+        Me.Pic_Led_ReadFile.Size = New System.Drawing.Size(14, 14)
         Me.Pic_Led_ReadFile.TabIndex = 202
         Me.Pic_Led_ReadFile.TabStop = False
         '
@@ -611,7 +611,7 @@ Partial Class frmMain
         Me.Panel_FW_Updated.Location = New System.Drawing.Point(346, 347)
         Me.Panel_FW_Updated.Name = "Panel_FW_Updated"
         Me.Panel_FW_Updated.Size = New System.Drawing.Size(149, 90)
-        Me.Panel_FW_Updated.TabIndex = FW_CODE_REWIND1_STD
+        Me.Panel_FW_Updated.TabIndex = 200
         Me.Panel_FW_Updated.Visible = False
         '
         'lbl_FWUpdated_extended
@@ -629,7 +629,7 @@ Partial Class frmMain
         '
         Me.Label11.AutoSize = True
         Me.Label11.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label11.Location = New System.Drawing.Point(FIELD_LANG_GRE, 15)
+        Me.Label11.Location = New System.Drawing.Point(12, 15)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(57, 15)
         Me.Label11.TabIndex = 6
@@ -638,36 +638,36 @@ Partial Class frmMain
         'lbl_FWUpdated_FWCode
         '
         Me.lbl_FWUpdated_FWCode.AutoSize = True
-        Me.lbl_FWUpdated_FWCode.BackColor = System.Drawing.Color.FromArgb(CType(CType(213, Byte), Integer), CType(CType(228, Byte), Integer), FW_CODE_DEVCONTROL2)
+        Me.lbl_FWUpdated_FWCode.BackColor = System.Drawing.Color.FromArgb(CType(CType(213, Byte), Integer), CType(CType(228, Byte), Integer), CType(CType(230, Byte), Integer))
         Me.lbl_FWUpdated_FWCode.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lbl_FWUpdated_FWCode.ForeColor = System.Drawing.Color.Blue
         Me.lbl_FWUpdated_FWCode.Location = New System.Drawing.Point(81, 17)
         Me.lbl_FWUpdated_FWCode.Name = "lbl_FWUpdated_FWCode"
-        Me.lbl_FWUpdated_FWCode.Size = New System.Drawing.Size(45, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.lbl_FWUpdated_FWCode.Size = New System.Drawing.Size(45, 20)
         Me.lbl_FWUpdated_FWCode.TabIndex = 5
         Me.lbl_FWUpdated_FWCode.Text = "XXX"
         '
         'lbl_FWUpdated_NewVer
         '
         Me.lbl_FWUpdated_NewVer.AutoSize = True
-        Me.lbl_FWUpdated_NewVer.BackColor = System.Drawing.Color.FromArgb(CType(CType(213, Byte), Integer), CType(CType(228, Byte), Integer), FW_CODE_DEVCONTROL2)
+        Me.lbl_FWUpdated_NewVer.BackColor = System.Drawing.Color.FromArgb(CType(CType(213, Byte), Integer), CType(CType(228, Byte), Integer), CType(CType(230, Byte), Integer))
         Me.lbl_FWUpdated_NewVer.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lbl_FWUpdated_NewVer.ForeColor = System.Drawing.Color.Blue
         Me.lbl_FWUpdated_NewVer.Location = New System.Drawing.Point(80, 66)
         Me.lbl_FWUpdated_NewVer.Name = "lbl_FWUpdated_NewVer"
-        Me.lbl_FWUpdated_NewVer.Size = New System.Drawing.Size(44, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.lbl_FWUpdated_NewVer.Size = New System.Drawing.Size(44, 20)
         Me.lbl_FWUpdated_NewVer.TabIndex = 4
         Me.lbl_FWUpdated_NewVer.Text = "1.00"
         '
         'lbl_FWUpdated_PrevVer
         '
         Me.lbl_FWUpdated_PrevVer.AutoSize = True
-        Me.lbl_FWUpdated_PrevVer.BackColor = System.Drawing.Color.FromArgb(CType(CType(213, Byte), Integer), CType(CType(228, Byte), Integer), FW_CODE_DEVCONTROL2)
+        Me.lbl_FWUpdated_PrevVer.BackColor = System.Drawing.Color.FromArgb(CType(CType(213, Byte), Integer), CType(CType(228, Byte), Integer), CType(CType(230, Byte), Integer))
         Me.lbl_FWUpdated_PrevVer.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lbl_FWUpdated_PrevVer.ForeColor = System.Drawing.Color.Blue
         Me.lbl_FWUpdated_PrevVer.Location = New System.Drawing.Point(80, 43)
         Me.lbl_FWUpdated_PrevVer.Name = "lbl_FWUpdated_PrevVer"
-        Me.lbl_FWUpdated_PrevVer.Size = New System.Drawing.Size(44, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.lbl_FWUpdated_PrevVer.Size = New System.Drawing.Size(44, 20)
         Me.lbl_FWUpdated_PrevVer.TabIndex = 3
         Me.lbl_FWUpdated_PrevVer.Text = "1.00"
         '
@@ -760,7 +760,7 @@ Partial Class frmMain
         Me.Label2.Location = New System.Drawing.Point(2, 8)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(18, 13)
-        Me.Label2.TabIndex = FW_CODE_REWIND1_STD
+        Me.Label2.TabIndex = 200
         Me.Label2.Text = "ID"
         '
         'Label3
@@ -807,7 +807,7 @@ Partial Class frmMain
         Me.Panel_FWUpd_InsertNewIp.Controls.Add(Me.lblFWUpd_NewIP)
         Me.Panel_FWUpd_InsertNewIp.Location = New System.Drawing.Point(158, 315)
         Me.Panel_FWUpd_InsertNewIp.Name = "Panel_FWUpd_InsertNewIp"
-        Me.Panel_FWUpd_InsertNewIp.Size = New System.Drawing.Size(340, MICRO_CODE_RZ)
+        Me.Panel_FWUpd_InsertNewIp.Size = New System.Drawing.Size(340, 26)
         Me.Panel_FWUpd_InsertNewIp.TabIndex = 196
         Me.Panel_FWUpd_InsertNewIp.Visible = False
         '
@@ -870,7 +870,7 @@ Partial Class frmMain
         Me.chkAutoFirmwareWrite.CheckState = System.Windows.Forms.CheckState.Checked
         Me.chkAutoFirmwareWrite.Location = New System.Drawing.Point(355, 240)
         Me.chkAutoFirmwareWrite.Name = "chkAutoFirmwareWrite"
-        Me.chkAutoFirmwareWrite.Size = New System.Drawing.Size(60, MB_IREG_REW_SIM_ERR_START_REG)
+        Me.chkAutoFirmwareWrite.Size = New System.Drawing.Size(60, 35)
         Me.chkAutoFirmwareWrite.TabIndex = 191
         Me.chkAutoFirmwareWrite.Text = "Auto Write"
         Me.chkAutoFirmwareWrite.UseVisualStyleBackColor = True
@@ -882,7 +882,7 @@ Partial Class frmMain
         Me.txtFWUpd_FileName.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtFWUpd_FileName.Location = New System.Drawing.Point(119, 41)
         Me.txtFWUpd_FileName.Name = "txtFWUpd_FileName"
-        Me.txtFWUpd_FileName.Size = New System.Drawing.Size(344, MB_IREG_REW_MODEM_FW_NREGS)
+        Me.txtFWUpd_FileName.Size = New System.Drawing.Size(344, 20)
         Me.txtFWUpd_FileName.TabIndex = 188
         '
         'chkSendFromFirst
@@ -911,7 +911,7 @@ Partial Class frmMain
         '
         Me.Label1.AutoSize = True
         Me.Label1.Font = New System.Drawing.Font("Arial", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.Location = New System.Drawing.Point(WEB_MAX_FILES, 242)
+        Me.Label1.Location = New System.Drawing.Point(30, 242)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(188, 18)
         Me.Label1.TabIndex = 185
@@ -923,7 +923,7 @@ Partial Class frmMain
         Me.PictureBox1.BackColor = System.Drawing.Color.White
         Me.PictureBox1.Image = CType(resources.GetObject("PictureBox1.Image"), System.Drawing.Image)
         Me.PictureBox1.Location = New System.Drawing.Point(344, 440)
-        Me.PictureBox1.Margin = New System.Windows.Forms.Padding(FIELD_LANG_POR)
+        Me.PictureBox1.Margin = New System.Windows.Forms.Padding(10)
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.Size = New System.Drawing.Size(152, 41)
         Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
