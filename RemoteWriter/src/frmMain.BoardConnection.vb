@@ -22,7 +22,7 @@ Partial Public Class frmMain
         Dim int_reg_offsets(300) As Integer
         Dim double_value As Double
         Dim enMsgErr As EnumMessageErrors
-        Dim str_array(FIELD_LANG_SPA - 1) As String
+        Dim str_array(10) As String
         Dim str_rep_id As String
         Dim str_serial_number As String
         Dim str_message As String
@@ -340,7 +340,7 @@ Partial Public Class frmMain
                         End If
                         flgIsRewind3 = True
 
-                        enMsgErr = MB_IntSel_ReadInputRegisters(Modbus_Interface, short_modbus_slave_address, 1, FIELD_LANG_POR, int_reg_array)
+                        enMsgErr = MB_IntSel_ReadInputRegisters(Modbus_Interface, short_modbus_slave_address, 1, 10, int_reg_array)
 
                         If (enMsgErr = EnumMessageErrors.R_ERROR_SUCCESS) Then
                             int_value_16bit = int_reg_array(5)
@@ -553,7 +553,7 @@ Partial Public Class frmMain
                 lblMessage.Text = "Connected"
                 ' Clearing this flag lets the interrogation timer poll again.
                 blnWaitingResponse = False
-                Thread.Sleep(FW_CODE_REWIND1_STD)
+                Thread.Sleep(200)
             Else
                 If (Modbus_Interface = EnumInterface.INTERFACE_SERIALPORT) Then
                     Close_Serial_Port()
@@ -961,7 +961,7 @@ Partial Public Class frmMain
             If (blnConnectionActive = True) Then
                 short_modbus_slave_address = CShort(txtMBAddr.Text)
 
-                enMsgErr = MB_IntSel_ReadInputRegisters(Modbus_Interface, short_modbus_slave_address, 264, MB_IREG_REW_MODEM_FW_NREGS, int_reg_array)
+                enMsgErr = MB_IntSel_ReadInputRegisters(Modbus_Interface, short_modbus_slave_address, 264, 20, int_reg_array)
 
                 If (enMsgErr = EnumMessageErrors.R_ERROR_SUCCESS) Then
                     ' 32-bit values are built as the high word shifted left by 16 plus the low
@@ -970,7 +970,7 @@ Partial Public Class frmMain
                     ' and the function returns False.
                     uint32_value = CUInt(int_reg_array(15))
                     uint32_value = uint32_value << 16
-                    uint32_value = uint32_value + CUInt(int_reg_array(N_FIELDS_FILE_RW_BOARDS))
+                    uint32_value = uint32_value + CUInt(int_reg_array(14))
 
                     txtDevInfo_Tank_CapLit.Text = uint32_value.ToString
 
@@ -986,11 +986,11 @@ Partial Public Class frmMain
 
                         uint32_value = CUInt(int_reg_array(13))
                         uint32_value = uint32_value << 16
-                        uint32_value = uint32_value + CUInt(int_reg_array(FIELD_LANG_GRE))
+                        uint32_value = uint32_value + CUInt(int_reg_array(12))
 
                         txtDevInfo_Tank_LevLit.Text = uint32_value.ToString
 
-                        uint32_value = CUInt(int_reg_array(FIELD_LANG_SPA))
+                        uint32_value = CUInt(int_reg_array(11))
 
                         ' The percentage is stored in tenths, so 456 is shown as "45.6".
                         double_value = uint32_value

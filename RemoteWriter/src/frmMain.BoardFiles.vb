@@ -290,15 +290,15 @@ Partial Public Class frmMain
                                                                 End If
                                                             End If
 
-                                                            If asplits.GetLength(0) > FIELD_LANG_POR Then
-                                                                strValue = asplits(FIELD_LANG_POR).Trim
+                                                            If asplits.GetLength(0) > 10 Then
+                                                                strValue = asplits(10).Trim
                                                                 If IsNumeric(strValue) Then
                                                                     i32WTimeSerMotx = CInt(strValue)
                                                                 End If
                                                             End If
 
-                                                            If asplits.GetLength(0) > FIELD_LANG_SPA Then
-                                                                strValue = asplits(FIELD_LANG_SPA).Trim
+                                                            If asplits.GetLength(0) > 11 Then
+                                                                strValue = asplits(11).Trim
                                                                 If IsNumeric(strValue) Then
                                                                     i32WTimeEthMotx = CInt(strValue)
                                                                 End If
@@ -314,7 +314,7 @@ Partial Public Class frmMain
                                                             ' non-numeric column 13 leaves the upper bound at
                                                             ' 9999.
                                                             Try
-                                                                strValue = asplits(FIELD_LANG_GRE).Trim
+                                                                strValue = asplits(12).Trim
                                                                 If IsNumeric(strValue) Then
                                                                     intFwRevMin_Motx = CInt(strValue)
                                                                 End If
@@ -342,8 +342,8 @@ Partial Public Class frmMain
                                                                 ' give i32MemStartAddr_Low = &H1A000 = 106496. Six
                                                                 ' digits or fewer are used whole for both. Text that
                                                                 ' is not hex leaves both at 0.
-                                                                If asplits.Count > N_FIELDS_FILE_RW_BOARDS Then
-                                                                    strValue = asplits(N_FIELDS_FILE_RW_BOARDS).Trim
+                                                                If asplits.Count > 14 Then
+                                                                    strValue = asplits(14).Trim
 
                                                                     If strValue.Length > 0 Then
                                                                         If IsNumeric("&H" & strValue) Then

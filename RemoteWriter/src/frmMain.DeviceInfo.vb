@@ -85,9 +85,9 @@ Partial Public Class frmMain
                     _tmpStr5 = ""
                     Try
                         For tmping = 0 To 7
-                            ' FIELD_LANG_POR is 10 here, so words 10..17 (registers 311..318) give
+                            ' Words 10..17 (registers 311..318) give
                             ' 16 characters.
-                            CodeCompare = ReadVal(tmping + FIELD_LANG_POR)
+                            CodeCompare = ReadVal(tmping + 10)
                             _tmpStr1 = Chr(CodeCompare >> 8)
                             _tmpStr5 = _tmpStr5 & _tmpStr1
                             _tmpStr1 = Chr(CodeCompare And &HFF)
@@ -110,8 +110,8 @@ Partial Public Class frmMain
                     ValRead += CType(ReadVal(22), UInteger)
                     Me.txtDevInfo_Traffic_Tx.Text = ValRead.ToString
 
-                    ' MICRO_CODE_RX is 25, so this pairs word 25 (high) with word 24 (low).
-                    ValRead = CType(ReadVal(MICRO_CODE_RX), UInteger)
+                    ' This pairs word 25 (high) with word 24 (low).
+                    ValRead = CType(ReadVal(25), UInteger)
                     ValRead <<= 16
                     ValRead += CType(ReadVal(24), UInteger)
                     Me.txtDevInfo_Traffic_Rx.Text = ValRead.ToString
@@ -137,11 +137,10 @@ Partial Public Class frmMain
                     Me.txtDevInfo_SIM_Status.Text = _tmpStr1
 
                     _tmpStr2 = ""
-                    ' This loop has no inner Try. Words 30..40 (FIELD_LANG_POR is 10,
-                    ' WEB_MAX_FILES is 30) give 22 characters, and a Chr failure here ends the
-                    ' whole function through the outer Catch.
-                    For tmping = 0 To FIELD_LANG_POR
-                        CodeCompare = ReadVal(tmping + WEB_MAX_FILES)
+                    ' This loop has no inner Try. Words 30..40 give 22 characters, and a Chr
+                    ' failure here ends the whole function through the outer Catch.
+                    For tmping = 0 To 10
+                        CodeCompare = ReadVal(tmping + 30)
                         _tmpStr1 = Chr(CodeCompare >> 8)
                         _tmpStr2 = _tmpStr2 & _tmpStr1
                         _tmpStr1 = Chr(CodeCompare And &HFF)
@@ -475,7 +474,7 @@ Partial Public Class frmMain
                         End If
                         ' Bounds are 10 and 14, so words 10..14 (registers 211..215) give 10
                         ' characters.
-                        For tmping = Me.FIELD_LANG_POR To Me.N_FIELDS_FILE_RW_BOARDS
+                        For tmping = 10 To 14
                             CodeCompare = ReadVal(tmping)
                             _tmpStr1 = Chr(CodeCompare >> 8)
                             _tmpStr3 = _tmpStr3 & _tmpStr1
@@ -502,9 +501,9 @@ Partial Public Class frmMain
                         Me.txtDevInfo_GPS_HDOP.Text = HDOPVal.ToString("0.0")
 
                         _tmpStr6 = ""
-                        ' MICRO_CODE_RX is 25, so words 21..25 (registers 222..226) give 10 date
+                        ' Words 21..25 (registers 222..226) give 10 date
                         ' characters.
-                        For tmping = 21 To Me.MICRO_CODE_RX
+                        For tmping = 21 To 25
                             CodeCompare = ReadVal(tmping)
                             _tmpStr1 = Chr(CodeCompare >> 8)
                             _tmpStr6 = _tmpStr6 & _tmpStr1
@@ -514,9 +513,9 @@ Partial Public Class frmMain
                         Me.txtDevInfo_GPS_UTC_Date.Text = _tmpStr6
 
                         _tmpStr6 = ""
-                        ' MICRO_CODE_RZ is 26, so words 26..29 (registers 227..230) give 8 time
+                        ' Words 26..29 (registers 227..230) give 8 time
                         ' characters.
-                        For tmping = Me.MICRO_CODE_RZ To 29
+                        For tmping = 26 To 29
                             CodeCompare = ReadVal(tmping)
                             _tmpStr1 = Chr(CodeCompare >> 8)
                             _tmpStr6 = _tmpStr6 & _tmpStr1
@@ -531,12 +530,12 @@ Partial Public Class frmMain
                     If (Me.i32_Device_FW_Code = Me.FW_CODE_REWIND2 And
                          Me.i32_Device_FW_Rev >= 123) Then
                         _tmpStr5 = ""
-                        ' Reads 25 registers (MICRO_CODE_RX) from 361 into the start of ReadVal.
+                        ' Reads 25 registers from 361 into the start of ReadVal.
                         ' Position data must already be decoded by this point, because it is
                         ' overwritten here.
                         MBError = MB_IntSel_ReadInputRegisters(Modbus_Interface,
                                                            MBSlaveAddress, 361,
-                                                           Me.MICRO_CODE_RX, ReadVal)
+                                                           25, ReadVal)
                         If MBError = EnumMessageErrors.NO_ERROR_RX_OK Then
 
                             ' 25 words give a 50-character GPS firmware string. If this read

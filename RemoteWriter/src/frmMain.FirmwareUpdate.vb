@@ -150,7 +150,7 @@ Partial Public Class frmMain
                 PanelDevConnected.Visible = True
 
                 ' The constant is used here as a 20 ms pause.
-                System.Threading.Thread.Sleep(MB_IREG_REW_MODEM_FW_NREGS)            ' attesa comunicazione modbus
+                System.Threading.Thread.Sleep(20)            ' attesa comunicazione modbus
 
                 ' =============================================================   Firmware Transfer 
                 If Firmware_Transfer() Then
@@ -307,7 +307,7 @@ Partial Public Class frmMain
                                             Application.DoEvents()
                                             blnNewIpInserted = True
                                             ' The constant is used here as a 200 ms pause.
-                                            System.Threading.Thread.Sleep(FW_CODE_REWIND1_STD)     ' attesa riconnessione
+                                            System.Threading.Thread.Sleep(200)     ' attesa riconnessione
                                         Else
                                             ' La variazione dell'IP è obbligatoria
                                             Panel_FWUpd_InsertNewIp.Visible = True
@@ -322,12 +322,12 @@ Partial Public Class frmMain
                                             ' btFWUpd_NewIPOK_Click sets it, or the run is stopped
                                             ' or ended.
                                             blnNewIpInserted = False
-                                            System.Threading.Thread.Sleep(FW_CODE_REWIND1_STD)  ' attesa riconnessione
+                                            System.Threading.Thread.Sleep(200)  ' attesa riconnessione
                                         End If
                                         ' DoEvents keeps the form responsive so the OK, Stop or
                                         ' Reset click can change the flags this loop checks.
                                         Do
-                                            System.Threading.Thread.Sleep(MB_IREG_REW_MODEM_FW_NREGS)
+                                            System.Threading.Thread.Sleep(20)
                                             Application.DoEvents()
                                         Loop Until blnNewIpInserted Or blnStopTx Or btStart.Enabled
                                     End If
@@ -412,9 +412,9 @@ Partial Public Class frmMain
                                                     Application.DoEvents()
 
                                                     blnNewIpInserted = False
-                                                    System.Threading.Thread.Sleep(FW_CODE_REWIND1_STD)  ' attesa riconnessione
+                                                    System.Threading.Thread.Sleep(200)  ' attesa riconnessione
                                                     Do
-                                                        System.Threading.Thread.Sleep(MB_IREG_REW_MODEM_FW_NREGS)
+                                                        System.Threading.Thread.Sleep(20)
                                                         Application.DoEvents()
                                                     Loop Until blnNewIpInserted Or blnStopTx Or btStart.Enabled
                                                 Else

@@ -92,7 +92,7 @@ Partial Public Class frmMain
                         Pic_Led_Verify_Connect.BackColor = ColorPassed
                         Pic_Led_Verify_Connect.Update()
 
-                        Threading.Thread.Sleep(MB_IREG_REW_MODEM_FW_NREGS)
+                        Threading.Thread.Sleep(20)
 
                         blnError = Firmware_Verify()
                     Else
@@ -413,11 +413,11 @@ Partial Public Class frmMain
                                 lngTx_Data(7) = NumPacketRetrieve + 1               '   Index of current packet
                                 lngTx_Data(8) = iFlag_Last_Packet                   '   Flag to indicate that this is the last packet
                                 lngTx_Data(9) = 0
-                                lngTx_Data(FIELD_LANG_POR) = 0                           '
-                                lngTx_Data(FIELD_LANG_SPA) = 0                           '
-                                lngTx_Data(FIELD_LANG_GRE) = 0                           '
+                                lngTx_Data(10) = 0                           '
+                                lngTx_Data(11) = 0                           '
+                                lngTx_Data(12) = 0                           '
                                 lngTx_Data(13) = (StartAddr >> 16)                   '   Memory Register Address, Hi part
-                                lngTx_Data(N_FIELDS_FILE_RW_BOARDS) = StartAddr And &HFFFFUL      '   Memory Register Address, Lo part
+                                lngTx_Data(14) = StartAddr And &HFFFFUL      '   Memory Register Address, Lo part
                                 lngTx_Data(15) = lb                         '   Number of programmed Bytes for this message
 
                                 Dim NumWord As Integer
@@ -466,10 +466,10 @@ Partial Public Class frmMain
 
                                 WordChk = WordChk + 1
                                 WordChk = WordChk And &HFFFF
-                                ' This overwrites the FIELD_LANG_GRE slot that was zeroed in the
+                                ' This overwrites the word 12 slot that was zeroed in the
                                 ' header, so the device is expected to return the checksum in that
                                 ' position.
-                                lngTx_Data(FIELD_LANG_GRE) = WordChk
+                                lngTx_Data(12) = WordChk
 
                                 lngTx_Data(y) = &HCFED
                                 y = y + 1

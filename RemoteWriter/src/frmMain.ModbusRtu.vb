@@ -547,7 +547,7 @@ Partial Public Class frmMain
             MBfunRequested = EnumModbusOpcodes.READ_DEVICE_ID
             Frame(1) = CType(MBfunRequested, Byte)
             ' Byte 2 of both device identification requests is the constant value 14.
-            Frame(2) = N_FIELDS_FILE_RW_BOARDS
+            Frame(2) = 14
             Frame(3) = &H1 ' Basic data
             Frame(4) = &H0 ' Object Id 1
             ReadDeviceId_Byte = MB_RTU_Trailer_Byte(Frame)
@@ -686,7 +686,7 @@ Partial Public Class frmMain
         Frame(0) = CType(BusAddress, Byte)
         MBfunRequested = EnumModbusOpcodes.READ_DEVICE_ID
         Frame(1) = CType(MBfunRequested, Byte)
-        Frame(2) = N_FIELDS_FILE_RW_BOARDS
+        Frame(2) = 14
         Frame(3) = &H3 ' Extended data
         Frame(4) = &H80 ' Object Id 1 ' Ask for FW version
         ReadDeviceId_Byte = MB_RTU_Trailer_Byte(Frame)
@@ -927,7 +927,7 @@ Partial Public Class frmMain
 
         Try
             ' chiamata a registro singolo o più registri
-            ReDim Frame(0 To FIELD_LANG_POR + WriteNumberOfRegisters * 2)
+            ReDim Frame(0 To 10 + WriteNumberOfRegisters * 2)
             Frame(0) = CType(BusAddress, Byte)
             MBfunRequested = EnumModbusOpcodes.READ_AND_WRITE_REGISTER
             Frame(1) = CType(MBfunRequested, Byte)

@@ -138,8 +138,8 @@ Partial Public Class frmMain
                     End If
                     '' se il nome File non contiene in ultimo nessuna modifica (aggiunta es. _V10 etc.
                     '' si estrae la versione dal nome del File
-                    If FileNameOnly.Length > FIELD_LANG_GRE Then
-                        ' Needs more than FIELD_LANG_GRE (12) characters. Characters 2-4 give the
+                    If FileNameOnly.Length > 12 Then
+                        ' Needs more than 12 characters. Characters 2-4 give the
                         ' micro code, 5-8 the firmware code and 9-12 the revision, so
                         ' "AB1234567890123" yields micro 123, code 4567 and revision 8901.
                         ' Non-numeric fields stay 0, and exceptions here are swallowed.

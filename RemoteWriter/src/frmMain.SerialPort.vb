@@ -231,7 +231,7 @@ Partial Public Class frmMain
 
                 'se non lo aspetto non lo vede..
                 If ChkUSB.Checked = False Then
-                    System.Threading.Thread.Sleep(FIELD_LANG_POR)
+                    System.Threading.Thread.Sleep(10)
                 End If
 
                 Do
@@ -703,9 +703,9 @@ Partial Public Class frmMain
                                         Exit For
 
                                     Case EnumModbusOpcodes.READ_DEVICE_ID
-                                        If iSerialRxCnt >= iMBfixed_len + FIELD_LANG_POR Then 'metto 10 e non 6 perchè nel caso di risposta errata, se dovesse interpretare un errore con valore <4 tipo 253 rimarrei all'infinito
+                                        If iSerialRxCnt >= iMBfixed_len + 10 Then 'metto 10 e non 6 perchè nel caso di risposta errata, se dovesse interpretare un errore con valore <4 tipo 253 rimarrei all'infinito
                                             ' serie di 04 byte Id fissi (11,06,0001,FF) + 03 byte oggetto (id1,len1,val1) + 03 byte oggetto (id2,len2,val2) + CRC
-                                            iMBmsg_len = FIELD_LANG_POR
+                                            iMBmsg_len = 10
                                             ' The length starts at 10 and grows by 2 plus each
                                             ' object's length byte. One object with a length of 5
                                             ' gives 10 + 7 = 17. If the estimate runs past the

@@ -117,11 +117,11 @@ Partial Public Class frmMain
             ' returns without a message box.
             i16_Addr = CType(txtMBAddr.Text, Short)
             i32_Buff(0) = &HF2A6
-            i32_Buff(1) = RXBUF_MAXBYTES
+            i32_Buff(1) = 300
 
             i32_cmd_base = 62000
             i32_reg_addr = i32_cmd_base + 1
-            ' The first write sends two registers, &HF2A6 and RXBUF_MAXBYTES, to cmd_base + 1. If
+            ' The first write sends two registers, &HF2A6 and 300, to cmd_base + 1. If
             ' it fails, the connect light turns red and every later step is skipped.
             i32_ret_val = CType(MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, 2, i32_Buff), Int32)
             If i32_ret_val <> 0 Then
@@ -132,7 +132,7 @@ Partial Public Class frmMain
             Else
                 Pic_Led_WP_Connect.BackColor = ColorPassed
                 i32_Buff(0) = &HF2A6
-                i32_Buff(1) = RXBUF_MAXBYTES
+                i32_Buff(1) = 300
 
                 ' Reset display field
                 i32_Buff(2) = 0
@@ -144,12 +144,12 @@ Partial Public Class frmMain
                 i32_Buff(8) = 0
                 i32_Buff(9) = 0
                 ' Reset setup field
-                i32_Buff(FIELD_LANG_POR) = 1
+                i32_Buff(10) = 1
 
                 ' Eleven registers, 0 to 10, go out with register 10 set to 1. The erase status is
                 ' then read from register cmd_base + 11.
                 i32_reg_addr = i32_cmd_base + 1
-                i32_ret_val = CType(MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, FIELD_LANG_SPA, i32_Buff), Int32)
+                i32_ret_val = CType(MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, 11, i32_Buff), Int32)
 
                 If i32_ret_val <> 0 Then
                     blnCommunicationError = True
@@ -158,7 +158,7 @@ Partial Public Class frmMain
                     Dim ConnectionRetries As Integer = 0
                     Dim i16_Delay As Integer
                     i32CntSecond = 0
-                    ProgressBar_WebErase.Maximum = MB_IREG_REW_MODEM_FW_NREGS
+                    ProgressBar_WebErase.Maximum = 20
                     ProgressBar_WebErase.Value = 0
                     ProgressBar_WebErase.Refresh()
                     ' Waits half a second before the first status read, and again between polls
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                     ' supported, 2 means still erasing, 3 means done, and any other value is an
                     ' erase error. The loop runs until status 3, an error or blnStopTx.
                     Do
-                        i32_reg_addr = i32_cmd_base + FIELD_LANG_SPA
+                        i32_reg_addr = i32_cmd_base + 11
                         i32_ret_val = CType(MB_IntSel_ReadHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, 1, i32_Buff), Int32)
                         If i32_ret_val = 0 Then
                             ConnectionRetries = 0
@@ -180,7 +180,7 @@ Partial Public Class frmMain
                                 blnCommunicationError = True
                             ElseIf i16_Delay = 2 Then
                                 ' i32CntSecond is reset to 0 before the wait and compared on each
-                                ' poll with the bar maximum of MB_IREG_REW_MODEM_FW_NREGS (20).
+                                ' poll with the bar maximum of 20.
                                 ' Once it passes 20, the erase counts as timed out.
                                 If ProgressBar_WebErase.Maximum >= i32CntSecond Then
                                     ProgressBar_WebErase.Value = i32CntSecond
@@ -262,57 +262,57 @@ Partial Public Class frmMain
                 i32_Buff(8) = CType(u32_Temp, Int32)
                 u32_Temp = CType(u32_CheckFileSize And &HFFFF, UInt32)
                 i32_Buff(9) = CType(u32_Temp, Int32)
-                i32_Buff(FIELD_LANG_POR) = CType(u32_n_pack_i, Int32)
-                i32_Buff(FIELD_LANG_SPA) = CType(u32_tot_pack, Int32)
-                i32_Buff(FIELD_LANG_GRE) = Now.Day
+                i32_Buff(10) = CType(u32_n_pack_i, Int32)
+                i32_Buff(11) = CType(u32_tot_pack, Int32)
+                i32_Buff(12) = Now.Day
 
                 i32_Buff(13) = Now.Month
-                i32_Buff(N_FIELDS_FILE_RW_BOARDS) = Now.Year
+                i32_Buff(14) = Now.Year
                 i32_Buff(15) = Now.Hour
                 i32_Buff(16) = Now.Minute
                 i32_Buff(17) = Now.Second
                 i32_Buff(18) = 0
                 i32_Buff(19) = 0
-                i32_Buff(MB_IREG_REW_MODEM_FW_NREGS) = 0
+                i32_Buff(20) = 0
                 i32_Buff(21) = 0
                 i32_Buff(22) = 0
                 i32_Buff(23) = 0
                 i32_Buff(24) = 0
-                i32_Buff(MICRO_CODE_RX) = 0
-                i32_Buff(MICRO_CODE_RZ) = 0
-                i32_Buff(MICRO_CODE_SYNERGY) = 0
+                i32_Buff(25) = 0
+                i32_Buff(26) = 0
+                i32_Buff(27) = 0
 
                 '''' start revisione 07/03/2018
                 i32_Buff(28) = i32GlbWebFiles
 
                 i32_Buff(29) = i32GlbFileDim(0)
-                i32_Buff(WEB_MAX_FILES) = i32GlbFileDim(1)
+                i32_Buff(30) = i32GlbFileDim(1)
                 i32_Buff(31) = i32GlbFileDim(2)
                 i32_Buff(32) = i32GlbFileDim(3)
                 i32_Buff(33) = i32GlbFileDim(4)
                 i32_Buff(34) = i32GlbFileDim(5)
-                i32_Buff(MB_IREG_REW_SIM_ERR_START_REG) = i32GlbFileDim(6)
+                i32_Buff(35) = i32GlbFileDim(6)
                 i32_Buff(36) = i32GlbFileDim(7)
                 i32_Buff(37) = i32GlbFileDim(8)
                 i32_Buff(38) = i32GlbFileDim(9)
-                i32_Buff(39) = i32GlbFileDim(FIELD_LANG_POR)
-                i32_Buff(SERIAL_TIMEOUT) = i32GlbFileDim(FIELD_LANG_SPA)
-                i32_Buff(41) = i32GlbFileDim(FIELD_LANG_GRE)
+                i32_Buff(39) = i32GlbFileDim(10)
+                i32_Buff(40) = i32GlbFileDim(11)
+                i32_Buff(41) = i32GlbFileDim(12)
                 i32_Buff(42) = i32GlbFileDim(13)
-                i32_Buff(43) = i32GlbFileDim(N_FIELDS_FILE_RW_BOARDS)
+                i32_Buff(43) = i32GlbFileDim(14)
                 i32_Buff(44) = i32GlbFileDim(15)
                 i32_Buff(45) = i32GlbFileDim(16)
                 i32_Buff(46) = i32GlbFileDim(17)
                 i32_Buff(47) = i32GlbFileDim(18)
                 i32_Buff(48) = i32GlbFileDim(19)
-                i32_Buff(49) = i32GlbFileDim(MB_IREG_REW_MODEM_FW_NREGS)
+                i32_Buff(49) = i32GlbFileDim(20)
                 i32_Buff(50) = i32GlbFileDim(21)
                 i32_Buff(51) = i32GlbFileDim(22)
                 i32_Buff(52) = i32GlbFileDim(23)
                 i32_Buff(53) = i32GlbFileDim(24)
-                i32_Buff(54) = i32GlbFileDim(MICRO_CODE_RX)
-                i32_Buff(55) = i32GlbFileDim(MICRO_CODE_RZ)
-                i32_Buff(56) = i32GlbFileDim(MICRO_CODE_SYNERGY)
+                i32_Buff(54) = i32GlbFileDim(25)
+                i32_Buff(55) = i32GlbFileDim(26)
+                i32_Buff(56) = i32GlbFileDim(27)
                 i32_Buff(57) = i32GlbFileDim(28)
                 i32_Buff(58) = i32GlbFileDim(29)
                 ' create checksum16 of the file
@@ -409,11 +409,11 @@ Partial Public Class frmMain
                         i32_Buff(7) = i32_block_num
                         i32_Buff(8) = i32_last_packet
                         i32_Buff(9) = i32_block_complete
-                        i32_Buff(FIELD_LANG_POR) = CType(i32_packet_count, Int32)
-                        i32_Buff(FIELD_LANG_SPA) = 0
-                        i32_Buff(FIELD_LANG_GRE) = 0
+                        i32_Buff(10) = CType(i32_packet_count, Int32)
+                        i32_Buff(11) = 0
+                        i32_Buff(12) = 0
                         i32_Buff(13) = 0
-                        i32_Buff(N_FIELDS_FILE_RW_BOARDS) = 0
+                        i32_Buff(14) = 0
                         i32_Buff(15) = 0
                         i32_Buff(16) = 0
                         i32_Buff(17) = 0
@@ -428,7 +428,7 @@ Partial Public Class frmMain
                         Next
                         i32_packet_checksum_16 += 1
                         i32_packet_checksum_16 = i32_packet_checksum_16 And &HFFFF
-                        i32_Buff(FIELD_LANG_SPA) = i32_packet_checksum_16
+                        i32_Buff(11) = i32_packet_checksum_16
                         ' The trailer sits right after the last data register, and the write count
                         ' includes it. A full packet sends 83 registers. The 104-byte last packet
                         ' of a 1000-byte file sends 71.
@@ -460,14 +460,14 @@ Partial Public Class frmMain
                             i32_Buff(7) = 0
                             i32_Buff(8) = 0
                             i32_Buff(9) = 0
-                            i32_Buff(FIELD_LANG_POR) = 0
+                            i32_Buff(10) = 0
 
                             ' Each FAT block puts the header in registers 0 to 10, 64 table
                             ' entries in registers 11 to 74 and the trailer &HD4ED in register 75,
                             ' and writes 76 registers. Block n starts at entry (n - 1) * 64, so
                             ' the four blocks need 256 entries in i32WebFile_FAT. These frames
                             ' carry no checksum.
-                            i32_reg_addr = FIELD_LANG_SPA
+                            i32_reg_addr = 11
                             i32_idx_1 = (i32_fat_block - 1) * 64
 
                             For i32_cntr = 0 To 63
@@ -475,7 +475,7 @@ Partial Public Class frmMain
                             Next
                             i32_Buff(i32_reg_addr + i32_cntr) = &HD4ED
 
-                            i16_Numregs = CType(i32_cntr + FIELD_LANG_SPA + 1, Short)
+                            i16_Numregs = CType(i32_cntr + 11 + 1, Short)
                             i32_reg_addr = i32_cmd_base + 401
                             i32_ret_val = CType(MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, i16_Numregs, i32_Buff), Int32)
                             If i32_ret_val <> 0 Then
@@ -509,56 +509,56 @@ Partial Public Class frmMain
                         i32_Buff(8) = CType(u32_Temp, Int32)
                         u32_Temp = CType(u32_CheckFileSize And &HFFFF, UInt32)
                         i32_Buff(9) = CType(u32_Temp, Int32)
-                        i32_Buff(FIELD_LANG_POR) = CType(u32_n_pack_i, Int32)
-                        i32_Buff(FIELD_LANG_SPA) = CType(u32_tot_pack, Int32)
-                        i32_Buff(FIELD_LANG_GRE) = Now.Day
+                        i32_Buff(10) = CType(u32_n_pack_i, Int32)
+                        i32_Buff(11) = CType(u32_tot_pack, Int32)
+                        i32_Buff(12) = Now.Day
                         i32_Buff(13) = Now.Month
-                        i32_Buff(N_FIELDS_FILE_RW_BOARDS) = Now.Year
+                        i32_Buff(14) = Now.Year
                         i32_Buff(15) = Now.Hour
                         i32_Buff(16) = Now.Minute
                         i32_Buff(17) = Now.Second
                         i32_Buff(18) = 0
                         i32_Buff(19) = 0
-                        i32_Buff(MB_IREG_REW_MODEM_FW_NREGS) = 0
+                        i32_Buff(20) = 0
                         i32_Buff(21) = 0
                         i32_Buff(22) = 0
                         i32_Buff(23) = 0
                         i32_Buff(24) = 0
-                        i32_Buff(MICRO_CODE_RX) = 0
-                        i32_Buff(MICRO_CODE_RZ) = 0
-                        i32_Buff(MICRO_CODE_SYNERGY) = 0
+                        i32_Buff(25) = 0
+                        i32_Buff(26) = 0
+                        i32_Buff(27) = 0
 
                         '''' start revisione 07/03/2018
                         i32_Buff(28) = i32GlbWebFiles
 
                         i32_Buff(29) = i32GlbFileDim(0)
-                        i32_Buff(WEB_MAX_FILES) = i32GlbFileDim(1)
+                        i32_Buff(30) = i32GlbFileDim(1)
                         i32_Buff(31) = i32GlbFileDim(2)
                         i32_Buff(32) = i32GlbFileDim(3)
                         i32_Buff(33) = i32GlbFileDim(4)
                         i32_Buff(34) = i32GlbFileDim(5)
-                        i32_Buff(MB_IREG_REW_SIM_ERR_START_REG) = i32GlbFileDim(6)
+                        i32_Buff(35) = i32GlbFileDim(6)
                         i32_Buff(36) = i32GlbFileDim(7)
                         i32_Buff(37) = i32GlbFileDim(8)
                         i32_Buff(38) = i32GlbFileDim(9)
-                        i32_Buff(39) = i32GlbFileDim(FIELD_LANG_POR)
-                        i32_Buff(SERIAL_TIMEOUT) = i32GlbFileDim(FIELD_LANG_SPA)
-                        i32_Buff(41) = i32GlbFileDim(FIELD_LANG_GRE)
+                        i32_Buff(39) = i32GlbFileDim(10)
+                        i32_Buff(40) = i32GlbFileDim(11)
+                        i32_Buff(41) = i32GlbFileDim(12)
                         i32_Buff(42) = i32GlbFileDim(13)
-                        i32_Buff(43) = i32GlbFileDim(N_FIELDS_FILE_RW_BOARDS)
+                        i32_Buff(43) = i32GlbFileDim(14)
                         i32_Buff(44) = i32GlbFileDim(15)
                         i32_Buff(45) = i32GlbFileDim(16)
                         i32_Buff(46) = i32GlbFileDim(17)
                         i32_Buff(47) = i32GlbFileDim(18)
                         i32_Buff(48) = i32GlbFileDim(19)
-                        i32_Buff(49) = i32GlbFileDim(MB_IREG_REW_MODEM_FW_NREGS)
+                        i32_Buff(49) = i32GlbFileDim(20)
                         i32_Buff(50) = i32GlbFileDim(21)
                         i32_Buff(51) = i32GlbFileDim(22)
                         i32_Buff(52) = i32GlbFileDim(23)
                         i32_Buff(53) = i32GlbFileDim(24)
-                        i32_Buff(54) = i32GlbFileDim(MICRO_CODE_RX)
-                        i32_Buff(55) = i32GlbFileDim(MICRO_CODE_RZ)
-                        i32_Buff(56) = i32GlbFileDim(MICRO_CODE_SYNERGY)
+                        i32_Buff(54) = i32GlbFileDim(25)
+                        i32_Buff(55) = i32GlbFileDim(26)
+                        i32_Buff(56) = i32GlbFileDim(27)
                         i32_Buff(57) = i32GlbFileDim(28)
                         i32_Buff(58) = i32GlbFileDim(29)
                         ' create checksum16 of the file
@@ -590,7 +590,7 @@ Partial Public Class frmMain
 
                             ' Reset display field
                             i32_Buff(0) = &HF2A6
-                            i32_Buff(1) = RXBUF_MAXBYTES
+                            i32_Buff(1) = 300
 
                             i32_Buff(2) = 0
                             i32_Buff(3) = 0
@@ -603,19 +603,19 @@ Partial Public Class frmMain
                             ' Same header as the first reset, but 12 registers go out, with
                             ' register 11 set to 1 and register 10 cleared. The first reset wrote
                             ' 11 registers with register 10 set.
-                            i32_Buff(FIELD_LANG_POR) = 0
+                            i32_Buff(10) = 0
                             ' Reset setup field
-                            i32_Buff(FIELD_LANG_SPA) = 1
+                            i32_Buff(11) = 1
 
                             i32_reg_addr = i32_cmd_base + 1
-                            i32_ret_val = CType(MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, FIELD_LANG_GRE, i32_Buff), Integer)
+                            i32_ret_val = CType(MB_IntSel_PresetHoldingRegisters(Modbus_Interface, i16_Addr, i32_reg_addr, 12, i32_Buff), Integer)
                             If i32_ret_val = 0 Then
                                 ''' Programming BOARD FW
                                 ''' PROGRAMMING TRANSFER FW
                                 Dim ConnectionRetries As Integer = 0
                                 Dim i32_Step As Integer
                                 i32CntSecond = 0
-                                ProgressBar_WebTransfer.Maximum = MB_IREG_REW_MODEM_FW_NREGS
+                                ProgressBar_WebTransfer.Maximum = 20
                                 ProgressBar_WebTransfer.Value = 0
                                 ProgressBar_WebTransfer.Refresh()
                                 System.Threading.Thread.Sleep(500)
@@ -629,7 +629,7 @@ Partial Public Class frmMain
                                     If i32_ret_val = 0 Then
                                         ConnectionRetries = 0
                                         i32_Step = i32_Buff(0)
-                                        If i32_Step < 2 Or i32_Step > FIELD_LANG_GRE Then
+                                        If i32_Step < 2 Or i32_Step > 12 Then
                                             ''' ERROR on Web Page Transfer
                                             Pic_Led_WP_Transfer.BackColor = ColorNotPassed
                                             Pic_Led_WP_Transfer.Update()
@@ -651,7 +651,7 @@ Partial Public Class frmMain
                                                 MsgBox(MsgRetrieve("frmMain.WebPage_Transfer_TransfTimeout", "Web Page Transfer TIMEOUT !"))
                                                 blnCommunicationError = True
                                             End If
-                                        ElseIf i32_Step = FIELD_LANG_POR Then
+                                        ElseIf i32_Step = 10 Then
                                             ''' PROGRAMMING TRANSFER CONCLUDED WITH SUCCESS
                                             blnVal = True
                                             Pic_Led_WP_Transfer.BackColor = ColorPassed
