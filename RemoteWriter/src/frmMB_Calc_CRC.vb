@@ -111,7 +111,7 @@ Public Class frmMB_Calc_CRC
                 intResult = intResult \ 2
                 byt += 1
                 If (flag = 1) Then
-                    intResult = (intResult Xor &HA001) And &HFFFF
+                    intResult = (intResult Xor CRCCONST) And &HFFFF
                 End If
             End While
             i += 1
@@ -147,7 +147,7 @@ Public Class frmMB_Calc_CRC
                     intResult = intResult \ 2
                     byt += 1
                     If (flag = 1) Then
-                        intResult = (intResult Xor &HA001) And &HFFFF
+                        intResult = (intResult Xor CRCCONST) And &HFFFF
                     End If
                 End While
                 i += 1

@@ -521,7 +521,7 @@ Partial Public Class frmMain
                     ' The battery voltages are read for hardware variant 2 and for the REWIND 3
                     ' and DEVCONTROL 3 families. A failed read is only logged.
                     If (flgIsRewind3) Then
-                        enMsgErr = MB_IntSel_ReadInputRegisters(Modbus_Interface, short_modbus_slave_address, MB_IREG_REW_VBATT_START_REG, 4, int_reg_array)
+                        enMsgErr = MB_IntSel_ReadInputRegisters(Modbus_Interface, short_modbus_slave_address, MB_IREG_REW_VBATT_START_REG, MB_IREG_REW_VBATT_NREGS, int_reg_array)
 
                         If (enMsgErr = EnumMessageErrors.R_ERROR_SUCCESS) Then
                             ' Index 0 is the main battery and index 2 the backup, both in

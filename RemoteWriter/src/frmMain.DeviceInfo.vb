@@ -165,22 +165,22 @@ Partial Public Class frmMain
                     ' Minimum revisions for the SIM error register: codes 230 and 241 need 140 or
                     ' later, code 288 needs 123, code 351 needs 121. Any other code skips the
                     ' read.
-                    If (Me.i32_Device_FW_Code = Me.FW_CODE_DEVCONTROL2 Or
-                       Me.i32_Device_FW_Code = Me.FW_CODE_REWIND2) Then
-                        If (Me.i32_Device_FW_Code = Me.FW_CODE_REWIND2 And
+                    If (Me.i32_Device_FW_Code = FW_CODE_DEVCONTROL2 Or
+                       Me.i32_Device_FW_Code = FW_CODE_REWIND2) Then
+                        If (Me.i32_Device_FW_Code = FW_CODE_REWIND2 And
                            Me.i32_Device_FW_Rev >= 140) Then
                             bln_FWisEnoughRecent = True
                         End If
-                        If (Me.i32_Device_FW_Code = Me.FW_CODE_DEVCONTROL2 And
+                        If (Me.i32_Device_FW_Code = FW_CODE_DEVCONTROL2 And
                            Me.i32_Device_FW_Rev >= 140) Then
                             bln_FWisEnoughRecent = True
                         End If
                     Else
-                        If (Me.i32_Device_FW_Code = Me.FW_CODE_REWIND3 And
+                        If (Me.i32_Device_FW_Code = FW_CODE_REWIND3 And
                            Me.i32_Device_FW_Rev >= 123) Then
                             bln_FWisEnoughRecent = True
                         End If
-                        If (Me.i32_Device_FW_Code = Me.FW_CODE_DEVCONTROL3 And
+                        If (Me.i32_Device_FW_Code = FW_CODE_DEVCONTROL3 And
                            Me.i32_Device_FW_Rev >= 121) Then
                             bln_FWisEnoughRecent = True
                         End If
@@ -192,8 +192,8 @@ Partial Public Class frmMain
                         '                                     2=PIN requested
                         '                                     3=PUK requested
                         MBError = MB_IntSel_ReadInputRegisters(Modbus_Interface,
-                                                           MBSlaveAddress, Me.MB_IREG_REW_SIM_ERR_START_REG,
-                                                           3, ReadVal)
+                                                           MBSlaveAddress, MB_IREG_REW_SIM_ERR_START_REG,
+                                                           MB_IREG_REW_SIM_ERR_NREGS, ReadVal)
                         ' This read reuses ReadVal from index 0, so every field of the first block
                         ' must be decoded before it. If it fails, the status from word 29 stays
                         ' shown.
@@ -218,7 +218,7 @@ Partial Public Class frmMain
                     bln_FWisEnoughRecent = False
                     ' The modem firmware register exists only for code 288 at revision 202 or
                     ' later.
-                    If (Me.i32_Device_FW_Code = Me.FW_CODE_REWIND3 And
+                    If (Me.i32_Device_FW_Code = FW_CODE_REWIND3 And
                        Me.i32_Device_FW_Rev >= 202) Then
                         bln_FWisEnoughRecent = True
                     End If
@@ -527,7 +527,7 @@ Partial Public Class frmMain
                     End If
 
                     ''' Read GPS FW (specific for REWIND2 FW_CODE and FW_REV >= 123)
-                    If (Me.i32_Device_FW_Code = Me.FW_CODE_REWIND2 And
+                    If (Me.i32_Device_FW_Code = FW_CODE_REWIND2 And
                          Me.i32_Device_FW_Rev >= 123) Then
                         _tmpStr5 = ""
                         ' Reads 25 registers from 361 into the start of ReadVal.

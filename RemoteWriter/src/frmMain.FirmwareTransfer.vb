@@ -391,8 +391,8 @@ Partial Public Class frmMain
                                         ' one-based sequence number, 8 last-block flag, 9-11 zero,
                                         ' 12 checksum, 13-15 address and byte count, 16 onward
                                         ' data.
-                                        ReadReg(0) = &HCF51
-                                        ReadReg(1) = &H65
+                                        ReadReg(0) = FW_PACKET_IDENTIFIER
+                                        ReadReg(1) = FW_PACKET_VERSION
                                         If i32_FileMot_FW_Code_ToSimulate = 0 Then
                                             ReadReg(2) = i32_FileMot_FW_Code
                                         Else
@@ -453,11 +453,11 @@ Partial Public Class frmMain
                                         CRC16 += 1
                                         CRC16 = CRC16 And &HFFFF
                                         ReadReg(12) = CRC16
-                                        ' The trailer word 53229 goes right after the data, and
+                                        ' The trailer word FW_PACKET_ENDID goes right after the data, and
                                         ' BlockLen then grows by one to include it. For a full
                                         ' 128-byte block this gives 16 header registers, 64 data
                                         ' registers and 1 trailer, so 81 registers are written.
-                                        ReadReg(BlockLen) = 53229
+                                        ReadReg(BlockLen) = FW_PACKET_ENDID
                                         BlockLen += 1S
                                         For CntReg = 0 To BlockLen
                                             ModFWBlock(CntReg) = ReadReg(CntReg)

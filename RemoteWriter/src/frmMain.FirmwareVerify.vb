@@ -403,8 +403,8 @@ Partial Public Class frmMain
 
                                 ' Firmware Information
                                 '======================================================================
-                                lngTx_Data(0) = &HCF51
-                                lngTx_Data(1) = 101
+                                lngTx_Data(0) = FW_PACKET_IDENTIFIER
+                                lngTx_Data(1) = FW_PACKET_VERSION
                                 lngTx_Data(2) = i32_FileMot_FW_Code                 '   Code of FW Package
                                 lngTx_Data(3) = i32_FileMot_FW_Rev                  '   Revision of FW Package
                                 lngTx_Data(4) = i32NumMemBlocks                     '   Number of total Memory Blocks
@@ -471,7 +471,7 @@ Partial Public Class frmMain
                                 ' position.
                                 lngTx_Data(12) = WordChk
 
-                                lngTx_Data(y) = &HCFED
+                                lngTx_Data(y) = FW_PACKET_ENDID
                                 y = y + 1
 
                             Else

@@ -364,7 +364,7 @@ Partial Public Class frmMain
                     iVal_Crc \= 2
                     j += 1
                     If iFlg_Odd = 1 Then
-                        iVal_Crc = (iVal_Crc Xor &HA001) And 65535
+                        iVal_Crc = (iVal_Crc Xor CRCCONST) And 65535
                     End If
                 Loop
             Next
@@ -406,7 +406,7 @@ Partial Public Class frmMain
                         iVal_Crc \= 2
                         j += 1
                         If iFlg_Odd = 1 Then
-                            iVal_Crc = (iVal_Crc Xor &HA001) And 65535
+                            iVal_Crc = (iVal_Crc Xor CRCCONST) And 65535
                         End If
                     Loop
                 Next

@@ -66,8 +66,8 @@ Partial Public Class frmMain
             ' plus 104 bytes, so 8.
             u32_n_pack_i = 0
             If u32_CheckFileSize > 0 Then
-                u32_n_pack_i = CType((u32_CheckFileSize \ 128), UInt32)
-                u32_Temp = CType((u32_CheckFileSize Mod 128), UInt32)
+                u32_n_pack_i = CType((u32_CheckFileSize \ WEB_PACK_TX_LEN), UInt32)
+                u32_Temp = CType((u32_CheckFileSize Mod WEB_PACK_TX_LEN), UInt32)
                 If u32_Temp > 0 Then
                     u32_n_pack_i += 1
                 End If
@@ -77,8 +77,8 @@ Partial Public Class frmMain
             ' separate from the packet count.
             u32_tot_pack = 0
             If u32_CheckFileSize > 0 Then
-                u32_tot_pack = CType((u32_CheckFileSize \ 256), UInt32)
-                u32_Temp = CType((u32_CheckFileSize Mod 256), UInt32)
+                u32_tot_pack = CType((u32_CheckFileSize \ WEB_PACK_MEM_LEN), UInt32)
+                u32_Temp = CType((u32_CheckFileSize Mod WEB_PACK_MEM_LEN), UInt32)
                 If u32_Temp > 0 Then
                     u32_tot_pack += 1
                 End If
@@ -247,8 +247,8 @@ Partial Public Class frmMain
                 Next
 
                 ' Comando "START TRANSFER"
-                i32_Buff(0) = &HD0D1
-                i32_Buff(1) = 101
+                i32_Buff(0) = WEB_PACKET_INI_IDENTIFIER
+                i32_Buff(1) = WEB_PACKET_VERSION
                 i32_Buff(2) = i32_Device_FW_Code
                 i32_Buff(3) = i32_Device_FW_Rev
                 i32_Buff(4) = _version(0)
@@ -396,8 +396,8 @@ Partial Public Class frmMain
                             End If
                         End If
 
-                        i32_Buff(0) = &HD0D3
-                        i32_Buff(1) = 101
+                        i32_Buff(0) = WEB_PACKET_DAT_IDENTIFIER
+                        i32_Buff(1) = WEB_PACKET_VERSION
                         u32_Temp = u32_CheckFileSize
                         u32_Temp = u32_Temp >> 16
                         i32_Buff(2) = CType(u32_Temp, Int32)
@@ -450,8 +450,8 @@ Partial Public Class frmMain
 
                     If Not blnCommunicationError And Not blnStopTx Then
                         For i32_fat_block = 1 To 4
-                            i32_Buff(0) = &HD0D4
-                            i32_Buff(1) = 101
+                            i32_Buff(0) = WEB_PACKET_FAT_IDENTIFIER
+                            i32_Buff(1) = WEB_PACKET_VERSION
                             i32_Buff(2) = i32GlbWebFiles
                             i32_Buff(3) = i32_fat_block
                             i32_Buff(4) = 4
@@ -496,8 +496,8 @@ Partial Public Class frmMain
                         Next
 
                         ' Comando "END TRANSFER"
-                        i32_Buff(0) = &HD0D2
-                        i32_Buff(1) = 101
+                        i32_Buff(0) = WEB_PACKET_END_IDENTIFIER
+                        i32_Buff(1) = WEB_PACKET_VERSION
                         i32_Buff(2) = i32_Device_FW_Code
                         i32_Buff(3) = i32_Device_FW_Rev
                         i32_Buff(4) = _version(0)
