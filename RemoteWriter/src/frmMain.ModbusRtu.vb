@@ -102,7 +102,7 @@ Partial Public Class frmMain
         ' ------------------------------------------------------------------------------------
         ' preparazione comando per preset registro singolo o preset multiplo
 
-        Dim MB_RTU_PresetHoldingRegisters_Byte() As Byte = Nothing
+        Dim PresetHoldingRegisters_Byte() As Byte = Nothing
 
         Dim i As Integer
         Dim word As Integer
@@ -154,7 +154,7 @@ Partial Public Class frmMain
                 Next i
             End If
 
-            MB_RTU_PresetHoldingRegisters_Byte = MB_RTU_Trailer_Byte(Frame)
+            PresetHoldingRegisters_Byte = MB_RTU_Trailer_Byte(Frame)
 
 
         Catch exc As Exception
@@ -164,7 +164,7 @@ Partial Public Class frmMain
             LibErrorLogToDiskNet2.Log(strErr, True)
         End Try
 
-        Return MB_RTU_PresetHoldingRegisters_Byte
+        Return PresetHoldingRegisters_Byte
 
     End Function
 
@@ -424,7 +424,7 @@ Partial Public Class frmMain
         ' ------------------------------------------------------------------------------------
         'costruisce trama di richiesta lettura registro da schede-periferica
         Dim Frame() As Byte
-        Dim ReadMultipleWord_Byte() As Byte = Nothing
+        Dim ReadInputRegisters_Byte() As Byte = Nothing
 
         Try
             ' Costruzione
@@ -439,7 +439,7 @@ Partial Public Class frmMain
             Frame(4) = CType((NumberOfRegisters \ 256), Byte)
             Frame(5) = CType((NumberOfRegisters Mod 256), Byte)
 
-            ReadMultipleWord_Byte = MB_RTU_Trailer_Byte(Frame)
+            ReadInputRegisters_Byte = MB_RTU_Trailer_Byte(Frame)
         Catch exc As Exception
             Dim strErr As String
             strErr = exc.Message
@@ -447,7 +447,7 @@ Partial Public Class frmMain
             LibErrorLogToDiskNet2.Log(strErr, True)
         End Try
 
-        Return ReadMultipleWord_Byte
+        Return ReadInputRegisters_Byte
 
     End Function
     ''' <param name="ResultWords">Expected one index less, from zero!!!</param>
@@ -918,7 +918,7 @@ Partial Public Class frmMain
         ' ------------------------------------------------------------------------------------
         ' preparazione comando per preset registro singolo o preset multiplo
 
-        Dim MB_RTU_PresetHoldingRegisters_Byte() As Byte = Nothing
+        Dim ReadAndWriteHoldingRegisters_Byte() As Byte = Nothing
 
         Dim i As Integer
         Dim word As Integer
@@ -955,7 +955,7 @@ Partial Public Class frmMain
                 Frame(Index) = CType((word Mod 256), Byte)
             Next i
 
-            MB_RTU_PresetHoldingRegisters_Byte = MB_RTU_Trailer_Byte(Frame)
+            ReadAndWriteHoldingRegisters_Byte = MB_RTU_Trailer_Byte(Frame)
 
         Catch exc As Exception
             Dim strErr As String
@@ -965,7 +965,7 @@ Partial Public Class frmMain
             LibErrorLogToDiskNet2.Log(strErr, True)
         End Try
 
-        Return MB_RTU_PresetHoldingRegisters_Byte
+        Return ReadAndWriteHoldingRegisters_Byte
 
     End Function
 

@@ -745,7 +745,7 @@ Partial Public Class frmMain
     ''' read-back of Firmware_Verify (address command at base + 95, frame at base + 101) on the
     ''' web-page base 62000, and shows them. False on a bad address or count or a Modbus error.
     ''' </summary>
-    Private Function ReadWebPagesFromFlasSPI() As Boolean
+    Private Function ReadWebPagesFromFlashSPI() As Boolean
         Dim i32_Buff(300) As Integer
         Dim i32_NumBytes As Integer
         Dim i64_Addr As Long
@@ -789,7 +789,7 @@ Partial Public Class frmMain
     Private Sub bt_ReadWebPagesFromFlashSPI_Click(sender As Object, e As EventArgs) Handles bt_ReadWebPagesFromFlashSPI.Click
         Try
             ' A False result shows a message. An exception is only logged.
-            If Not ReadWebPagesFromFlasSPI() Then
+            If Not ReadWebPagesFromFlashSPI() Then
                 MsgBox("Lettura non riuscita ", MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception

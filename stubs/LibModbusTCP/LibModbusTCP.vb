@@ -68,11 +68,11 @@ Public Class LibModbusTCP
     End Sub
 
     Public Function ReadHoldingRegisters(ByVal bus As Short, ByVal firstReg As Integer, ByVal count As Short, ByRef words() As Integer) As EnumMessageErrors
-        Return ReadRegisters(3, bus, firstReg, count, words)
+        Return ReadRegisters(EnumModbusOpcodes.READ_HOLDING_REGISTERS, bus, firstReg, count, words)
     End Function
 
     Public Function ReadInputRegisters(ByVal bus As Short, ByVal firstReg As Integer, ByVal count As Short, ByRef words() As Integer) As EnumMessageErrors
-        Return ReadRegisters(4, bus, firstReg, count, words)
+        Return ReadRegisters(EnumModbusOpcodes.READ_INPUT_REGISTERS, bus, firstReg, count, words)
     End Function
 
     Public Function PresetHoldingRegisters(ByVal bus As Short, ByVal firstReg As Integer, ByVal count As Short, ByRef words() As Integer) As EnumMessageErrors
@@ -80,10 +80,10 @@ Public Class LibModbusTCP
         Dim pdu() As Byte
 
         If count = 1 Then
-            pdu = New Byte() {6, Hi(firstReg - 1), Lo(firstReg - 1), Hi(words(0)), Lo(words(0))}
+            pdu = New Byte() {EnumModbusOpcodes.PRESET_SINGLE_REGISTER, Hi(firstReg - 1), Lo(firstReg - 1), Hi(words(0)), Lo(words(0))}
         Else
             pdu = New Byte(5 + count * 2) {}
-            pdu(0) = 16
+            pdu(0) = EnumModbusOpcodes.PRESET_MULTIPLE_REGISTERS
             pdu(1) = Hi(firstReg - 1)
             pdu(2) = Lo(firstReg - 1)
             pdu(3) = Hi(count)
@@ -100,7 +100,7 @@ Public Class LibModbusTCP
         Dim reply() As Byte = Nothing
         Dim pdu() As Byte = New Byte(9 + writeCount * 2) {}
 
-        pdu(0) = 23
+        pdu(0) = EnumModbusOpcodes.READ_AND_WRITE_REGISTER
         pdu(1) = Hi(readFirst - 1)
         pdu(2) = Lo(readFirst - 1)
         pdu(3) = Hi(readCount)
@@ -131,7 +131,7 @@ Public Class LibModbusTCP
 
     Public Function ReportSlaveID(ByVal bus As Short, ByRef text As String) As EnumMessageErrors
         Dim reply() As Byte = Nothing
-        Dim result As EnumMessageErrors = Request(bus, New Byte() {17}, reply)
+        Dim result As EnumMessageErrors = Request(bus, New Byte() {EnumModbusOpcodes.REPORT_SLAVE_ID}, reply)
 
         If result = EnumMessageErrors.R_ERROR_NONE Then
             ' Same text as the program's RTU path: "EB0" and each data byte after the first in decimal.
@@ -167,7 +167,7 @@ Public Class LibModbusTCP
 
     Private Function ReadIdentification(ByVal bus As Short, ByVal readCode As Byte, ByVal objectId As Byte, ByRef objects() As String) As EnumMessageErrors
         Dim reply() As Byte = Nothing
-        Dim result As EnumMessageErrors = Request(bus, New Byte() {43, 14, readCode, objectId}, reply)
+        Dim result As EnumMessageErrors = Request(bus, New Byte() {EnumModbusOpcodes.READ_DEVICE_ID, 14, readCode, objectId}, reply)
 
         If result <> EnumMessageErrors.R_ERROR_NONE Then
             Return result
