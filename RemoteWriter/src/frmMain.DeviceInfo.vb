@@ -579,7 +579,7 @@ Partial Public Class frmMain
         frmModScan.Show()
     End Sub
 
-    Private Sub btTryReadMOT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReadMOT.Click
+    Private Sub btReadMOT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReadMOT.Click
         Dim _FileName As String
         _FileName = txtFileName.Text
         ' The LED colour changes only on success. A failed read leaves it as it was, and this
