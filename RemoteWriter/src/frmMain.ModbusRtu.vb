@@ -72,7 +72,7 @@ Partial Public Class frmMain
             trama = MB_RTU_MakePresetHoldingRegisters_Byte(BusAddress, FirstRegister, NumberOfRegisters, Words)
             ' Invio comando su RS485/ModBus
             Dim SlaveId As Byte
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             ' BusAddress must be between 0 and 255, or this conversion throws. The Catch leaves
             ' ErrCode at its start value.
             SlaveId = CType(BusAddress, Byte)
@@ -239,7 +239,7 @@ Partial Public Class frmMain
             ' invio comando su RS485/ModBus
             Dim errCodeLoc As EnumMessageErrors
             ' The 301-byte receive buffer is allocated before the send call, which fills it in.
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             SlaveId = CType(BusAddress, Byte)
             errCodeLoc = MB_RTU_SendRequestModbus_Byte(trama, risposta, SlaveId)
 
@@ -362,7 +362,7 @@ Partial Public Class frmMain
 
             ' invio comando su RS485/ModBus
             Dim errCodeLoc As EnumMessageErrors
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             SlaveId = CType(BusAddress, Byte)
             errCodeLoc = MB_RTU_SendRequestModbus_Byte(trama, risposta, SlaveId)
             If errCodeLoc = EnumMessageErrors.R_ERROR_NONE Then
@@ -512,7 +512,7 @@ Partial Public Class frmMain
 
             ' invio comando su RS485/ModBus
             Dim errCodeLoc As EnumMessageErrors
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             SlaveId = CType(BusAddress, Byte)
             errCodeLoc = MB_RTU_SendRequestModbus_Byte(trama, risposta, SlaveId)
 
@@ -649,7 +649,7 @@ Partial Public Class frmMain
 
             ' invio comando su RS485/ModBus
             Dim errCodeLoc As EnumMessageErrors
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             SlaveId = CType(BusAddress, Byte)
             errCodeLoc = MB_RTU_SendRequestModbus_Byte(trama, risposta, SlaveId)
 
@@ -764,7 +764,7 @@ Partial Public Class frmMain
 
             ' invio comando su RS485/ModBus
             Dim errCodeLoc As EnumMessageErrors
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             SlaveId = CType(BusAddress, Byte)
             errCodeLoc = MB_RTU_SendRequestModbus_Byte(trama, risposta, SlaveId)
 
@@ -884,7 +884,7 @@ Partial Public Class frmMain
 
             ' Invio comando su RS485/ModBus
             Dim SlaveId As Byte
-            ReDim risposta(0 To 300)
+            ReDim risposta(0 To RXBUF_MAXBYTES)
             SlaveId = CType(BusAddress, Byte)
             errCodeLoc = MB_RTU_SendRequestModbus_Byte(trama, risposta, SlaveId)
 

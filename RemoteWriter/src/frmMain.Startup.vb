@@ -21,7 +21,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' 301 bytes (0 to 300), since the upper bound is inclusive.
     ''' </summary>
-    Dim bySerialRxMsg(300) As Byte
+    Dim bySerialRxMsg(RXBUF_MAXBYTES) As Byte
     ''' <summary>
     ''' 16 bytes (0 to 15), the length of an MD5 digest and of one AES block.
     ''' </summary>
