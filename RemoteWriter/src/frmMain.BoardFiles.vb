@@ -21,7 +21,7 @@ Partial Public Class frmMain
         Try
             ' The number passed selects the language. The NumLang logged on failure is the value
             ' at the time of the failure.
-            LanguageChange(6, "Español")
+            LanguageChange(6, STR_LANG_SPA)
         Catch ex As Exception
             Log(ex.Message & "- Lang6_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
         End Try
@@ -29,7 +29,7 @@ Partial Public Class frmMain
 
     Private Sub Lang7_ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Lang7_ToolStripMenuItem.Click
         Try
-            LanguageChange(7, "ΕΛΛΗΝΙΚΑ")
+            LanguageChange(7, STR_LANG_GRE)
         Catch ex As Exception
             Log(ex.Message & "- Lang7_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
         End Try

@@ -843,7 +843,7 @@ Partial Public Class frmMain
                 If iNumLangToChange = 0 Then
                     ' Language 0 is never applied: with no text it becomes 2, English.
                     iNumLangToChange = 2
-                    strLangText = "English"
+                    strLangText = STR_LANG_ENG
                 Else
                     strLangText = iNumLangToChange.ToString
                 End If
@@ -873,7 +873,7 @@ Partial Public Class frmMain
         Try
             ' These numbers are the language ids passed to InitMessages and stored in
             ' KeyIdLanguage.
-            Call LanguageChange(1, "Italiano")
+            Call LanguageChange(1, STR_LANG_ITA)
         Catch ex As Exception
             Call LIBErrorLoggerNet2.LibErrorLogToDiskNet2.Log(ex.Message & "- Lang1_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
             Exit Sub
@@ -882,7 +882,7 @@ Partial Public Class frmMain
 
     Private Sub Lang2_ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Lang2_ToolStripMenuItem.Click
         Try
-            Call LanguageChange(2, "English")
+            Call LanguageChange(2, STR_LANG_ENG)
         Catch ex As Exception
             Call LIBErrorLoggerNet2.LibErrorLogToDiskNet2.Log(ex.Message & "- Lang2_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
             Exit Sub
@@ -891,7 +891,7 @@ Partial Public Class frmMain
 
     Private Sub Lang3_ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Lang3_ToolStripMenuItem.Click
         Try
-            Call LanguageChange(3, "Deutsch")
+            Call LanguageChange(3, STR_LANG_GER)
         Catch ex As Exception
             Call LIBErrorLoggerNet2.LibErrorLogToDiskNet2.Log(ex.Message & "- Lang3_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
             Exit Sub
@@ -900,7 +900,7 @@ Partial Public Class frmMain
 
     Private Sub Lang4_ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Lang4_ToolStripMenuItem.Click
         Try
-            Call LanguageChange(4, "Français")
+            Call LanguageChange(4, STR_LANG_FRE)
         Catch ex As Exception
             Call LIBErrorLoggerNet2.LibErrorLogToDiskNet2.Log(ex.Message & "- Lang4_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
             Exit Sub
@@ -909,7 +909,7 @@ Partial Public Class frmMain
 
     Private Sub Lang5_ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Lang5_ToolStripMenuItem.Click
         Try
-            Call LanguageChange(5, "Português")
+            Call LanguageChange(5, STR_LANG_POR)
         Catch ex As Exception
             Call LIBErrorLoggerNet2.LibErrorLogToDiskNet2.Log(ex.Message & "- Lang5_ToolStripMenuItem_Click - changing language. NumLang=" & NumLang, True)
             Exit Sub
